@@ -1,0 +1,27 @@
+Namespace Manager
+''' <summary>
+''' Builds one Parameter from the country, constant and model managers.
+''' </summary>
+Public Class ParameterManager
+
+    Public Function Read() As SPC.Entity.Parameter
+        Dim entity As New SPC.Entity.Parameter
+
+        Dim countryInformationManager As New CountryInformationManager
+        entity.Countries = countryInformationManager.Read()
+
+        Dim constantManager As New ConstantManager
+        entity.Constant = constantManager.Read()
+
+        Dim modelManager As New ModelManager
+        ' Models always come from the "Model" setting path, never from a caller-chosen one.
+        entity.Models = modelManager.Read()
+
+        Return entity
+    End Function
+
+    Public Sub Write(ByVal entity As SPC.Entity.Parameter)
+
+    End Sub
+End Class
+End Namespace
