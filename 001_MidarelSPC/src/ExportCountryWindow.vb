@@ -246,15 +246,26 @@ Partial Public Class ExportCountryWindow
         exporter = AddressOf Export
         ' Export runs on a thread-pool thread through the delegate's BeginInvoke. The delegate
         ' itself is passed as the async state so the callback can reach it.
-        result = exporter.BeginInvoke(Me.FileTextBox.Text, exportItems, AddressOf ExportCallback, exporter)
         _progress = New ProgressDialog()
         _progress.Message = Me.MessageManager.GetMessage(301)
+        result = exporter.BeginInvoke(Me.FileTextBox.Text, exportItems, AddressOf ExportCallback, exporter)
         _progress.ShowDialog(Me)
         ' This runs only after the progress dialog has closed. EndInvoke waits for Export to
         ' finish and rethrows any exception from it here, so the click handler still reports
         ' export failures.
         exporter.EndInvoke(result)
 
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the worker when Export has ended, well or not: closes the progress dialog on the UI
+    ''' thread once it is on screen, so that ShowDialog returns and EndInvoke reports the result.
+    ''' </summary>
+    Private Sub ExportCallback(ByVal ar As IAsyncResult)
+        Do Until _progress.IsHandleCreated AndAlso _progress.Visible
+            Threading.Thread.Sleep(10)
+        Loop
+        _progress.BeginInvoke(New MethodInvoker(AddressOf _progress.Close))
     End Sub
 
     Private Sub Export(ByVal fileName As String, ByVal items As Dictionary(Of String, Entity.CityInformationEntity))

@@ -208,10 +208,9 @@ Public Class ImportCountryWindow
         Dim method As ImportDelegate = New ImportDelegate(AddressOf Me.Import)
         ' Import runs on a thread-pool thread, so the progress dialog below can stay responsive
         ' while the workbook is read.
-        Dim iResult As IAsyncResult = method.BeginInvoke(FileTextBox.Text, city, AddressOf ImportCallback, method)
-
         _progress = New ProgressDialog
         _progress.Message = MessageManager.GetMessage(401)
+        Dim iResult As IAsyncResult = method.BeginInvoke(FileTextBox.Text, city, AddressOf ImportCallback, method)
         _progress.ShowDialog(Me)
 
         ' EndInvoke rethrows any exception raised inside Import, such as the header check failing.
@@ -229,6 +228,17 @@ Public Class ImportCountryWindow
         SetCityComboBox()
         CountryComboBox.Text = name
         CityComboBox.Text = name1
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the worker when Import has ended, well or not: closes the progress dialog on the UI
+    ''' thread once it is on screen, so that ShowDialog returns and EndInvoke reports the result.
+    ''' </summary>
+    Private Sub ImportCallback(ByVal ar As IAsyncResult)
+        Do Until _progress.IsHandleCreated AndAlso _progress.Visible
+            Threading.Thread.Sleep(10)
+        Loop
+        _progress.BeginInvoke(New MethodInvoker(AddressOf _progress.Close))
     End Sub
 
     '※箇所

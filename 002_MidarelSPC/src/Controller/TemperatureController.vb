@@ -69,7 +69,7 @@ Public Class TemperatureController
     ''' calling it twice doubles the records.
     ''' </summary>
     Private Sub Import(fileName As String, items As CityInformationEntity)
-        Dim workBook = Workbook.Load(fileName)
+        Dim workBook = Infragistics.Excel.Workbook.Load(fileName)
         If workBook.Worksheets.Count = 0 Then
             Throw New ApplicationException
         End If
