@@ -190,7 +190,7 @@ Namespace Entity
                 _lastAccessTime = di.LastAccessTime
                 _lastWriteTime = di.LastWriteTime
                 _name = GetEntryName(path)
-            ElseIf File.Exists(path) Then
+            ElseIf IO.File.Exists(path) Then
                 Dim fi As New FileInfo(path)
                 _attributes = fi.Attributes
                 _creationTime = fi.CreationTimeUtc

@@ -144,7 +144,7 @@ Public Class ServerSetting : Implements IComparable, ICloneable
     End Function
 End Class
 
-Public Class ServerSettingCollection : Inherits VALRIVIA.Framework.Collections.GenericCollection(Of ServerSetting) : Implements ICloneable
+Public Class ServerSettingCollection : Inherits PSC.Framework.Collections.GenericCollection(Of ServerSetting) : Implements ICloneable
     Public Sub New()
         MyBase.New()
     End Sub

@@ -44,7 +44,7 @@ Public MustInherit Class ZoneComponent
         End Set
     End Property
 
-    <ComponentModel.DefaultValue(0)> _
+    <System.ComponentModel.DefaultValue(0)> _
     Public Property DemandNo() As Int32
         Get
             Return _demandNo
@@ -54,7 +54,7 @@ Public MustInherit Class ZoneComponent
         End Set
     End Property
 
-    <ComponentModel.DefaultValue(3)> _
+    <System.ComponentModel.DefaultValue(3)> _
     Public Property SubTotalZoneLevel() As Int32
         Get
             Return _subTotalZoneLevel
@@ -64,7 +64,7 @@ Public MustInherit Class ZoneComponent
         End Set
     End Property
 
-    <ComponentModel.DefaultValue(TallyClassifications.Tenant)> _
+    <System.ComponentModel.DefaultValue(TallyClassifications.Tenant)> _
     Public Property TallyClassification() As TallyClassifications
         Get
             Return _tallyClassification

@@ -442,7 +442,7 @@ Public Class ZoneComposite
     ''' </summary>
     ''' <param name="outdoorCollection">外機情報のコレクション</param>
     ''' <param name="equipment">設定</param>
-    Public Sub SetOutdoorUnitNo(ByVal outdoorCollection As Midarel.Entity.OutdoorSettingCollection, ByVal equipment As Config.EquipmentEntity)
+    Public Sub SetOutdoorUnitNo(ByVal outdoorCollection As Midarel.Entity.OutdoorSettingCollection, ByVal equipment As Midarel.Entity.EquipmentEntity)
         Dim maxMatsuMulti As Integer = 0
         Dim lineNo As Integer = 1
         Dim moveValue_Other As Integer
@@ -527,7 +527,7 @@ Public Class ZoneComposite
     ''' </summary>
     ''' <param name="outdoorCollection">外機情報のコレクション</param>
     ''' <param name="equipment">設定</param>
-    Public Sub SetOutdoorLocalSerialNo(ByVal outdoorCollection As Midarel.Entity.OutdoorSettingCollection, ByVal equipment As Config.EquipmentEntity)
+    Public Sub SetOutdoorLocalSerialNo(ByVal outdoorCollection As Midarel.Entity.OutdoorSettingCollection, ByVal equipment As Midarel.Entity.EquipmentEntity)
         Dim maxMatsuMulti As Integer = 0
         Dim lineNo As Integer = 1
         Dim moveValue_Other As Integer

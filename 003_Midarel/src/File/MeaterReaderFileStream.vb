@@ -45,7 +45,7 @@ Namespace File
             If TypeOf collection Is MeaterReaderCollection Then Return Read(DirectCast(collection, MeaterReaderCollection))
         End Function
 
-        Public Function Read(ByVal collection As MeaterReaderCollection) As Integer
+        Public Overloads Function Read(ByVal collection As MeaterReaderCollection) As Integer
             Dim readByts As Integer = 0
 
             ' The header bytes are, in order: hour, minute, day.
@@ -72,7 +72,7 @@ Namespace File
 
         End Function
 
-        Public Function Read(ByVal entity As MeaterReaderEntity, ByVal length As Integer) As Integer
+        Public Overloads Function Read(ByVal entity As MeaterReaderEntity, ByVal length As Integer) As Integer
             Dim readByts As Integer = 0
             Dim buffers() As Byte = New Byte(length - 1) {}
             readByts += Read(buffers, 0, buffers.Length)

@@ -108,7 +108,7 @@ Namespace File
         ''' <summary>
         ''' 读文件
         ''' </summary>
-        Public Function Read(ByVal entity As OperationEntity, ByVal length As Integer) As Integer
+        Public Overloads Function Read(ByVal entity As OperationEntity, ByVal length As Integer) As Integer
             ' Decodes one record. Byte 0 is the group and byte 1 the tenant, followed by the
             ' indoor (In) block and then the outdoor (Out) block. Multi-byte fields are read in
             ' Intel order.

@@ -105,7 +105,7 @@ Namespace File
         ''' <summary>
         ''' 读文件
         ''' </summary>
-        Public Function Read(ByVal entity As OutdoorHeaterEntity, ByVal length As Integer) As Integer
+        Public Overloads Function Read(ByVal entity As OutdoorHeaterEntity, ByVal length As Integer) As Integer
             ' Decodes one record. Byte 0 is the group, then three In counters, then three Out
             ' counters.
             Dim position As Integer = 0

@@ -85,7 +85,7 @@ Namespace File
         ''' <summary>
         ''' 读文件
         ''' </summary>
-        Public Function Read(ByVal entity As PastRecordEntity, ByVal length As Integer) As Integer
+        Public Overloads Function Read(ByVal entity As PastRecordEntity, ByVal length As Integer) As Integer
             ' Decodes one 3-byte record: group, temperature and operation mode.
             Dim position As Integer = 0
 

@@ -104,7 +104,7 @@ Namespace File
         ''' <summary>
         ''' 读文件
         ''' </summary>
-        Public Function Read(ByVal entity As PowerMeterEntity, ByVal length As Integer) As Integer
+        Public Overloads Function Read(ByVal entity As PowerMeterEntity, ByVal length As Integer) As Integer
             Dim position As Integer = 0
 
             Dim bin() As Byte

@@ -1,5 +1,6 @@
 Imports System.IO
 Imports C1.C1Zip
+Imports Midarel.Entity
 
 Namespace File
     ''' <summary>
@@ -98,8 +99,9 @@ Namespace File
             ' Each Write replaces BaseStream with a new, empty stream. The entry content is not
             ' copied into it.
             _baseStream = New MemoryStream
-            If entry.IsDirectory Then
-                ' A directory entry is added by its full path under its entry name.
+            If entry.IsDirectory OrElse entry.Stream Is Nothing Then
+                ' A directory entry, or a file entry read from disk (it holds no stream), is added
+                ' by its full path under its entry name.
                 _zip.Entries.Add(entry.FullName, entry.Name)
             Else
                 Me.Write(entry.Stream, entry.Name)

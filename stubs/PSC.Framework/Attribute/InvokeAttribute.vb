@@ -1,0 +1,23 @@
+' Stand-in for PSC.Framework.Attribute.InvokeAttribute (the maker's framework, not to be had):
+' marks a method that a script step calls by its identifier.
+Namespace Attribute
+
+    <AttributeUsage(AttributeTargets.Method, AllowMultiple:=False)>
+    Public Class InvokeAttribute
+        Inherits System.Attribute
+
+        Private ReadOnly _identifier As String
+
+        Public Sub New(ByVal identifier As String)
+            _identifier = identifier
+        End Sub
+
+        Public ReadOnly Property Identifier() As String
+            Get
+                Return _identifier
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
