@@ -7,7 +7,6 @@ Namespace Net.Ftp
 
     Public Enum FileType
         ASCII
-        Binary
     End Enum
 
     Public Enum FtpCommand
@@ -20,10 +19,9 @@ Namespace Net.Ftp
         Public Property LocalStream As Stream
     End Class
 
-    ''' <summary>A reply of the server: its three-digit code and its text.</summary>
+    ''' <summary>A reply of the server: its three-digit code.</summary>
     Public Class Response
         Public Property Code As Integer
-        Public Property Text As String
     End Class
 
     ''' <summary>A command sent to the server and the reply it got.</summary>
@@ -31,9 +29,8 @@ Namespace Net.Ftp
         Public Property Response As Response
     End Class
 
-    ''' <summary>The entries of a server folder.</summary>
+    ''' <summary>The entries of a server folder, handed on to the script's invoker.</summary>
     Public Class Listing
-        Inherits List(Of String)
     End Class
 
     Public Class FtpClient

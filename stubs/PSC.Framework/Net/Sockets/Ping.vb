@@ -6,12 +6,9 @@ Namespace Net.Sockets
 
     Public Class Ping
 
-        ''' <summary>How long Send waits for the echo, in milliseconds.</summary>
-        Public Property Timeout As Integer = 5000
-
         Public Function Send(ByVal host As String) As PingReply
             Using pinger As New System.Net.NetworkInformation.Ping()
-                Return pinger.Send(host, Timeout)
+                Return pinger.Send(host)
             End Using
         End Function
 
