@@ -6,17 +6,11 @@ Namespace Attribute
     Public Class InvokeAttribute
         Inherits System.Attribute
 
-        Private ReadOnly _identifier As String
-
         Public Sub New(ByVal identifier As String)
-            _identifier = identifier
+            Me.Identifier = identifier
         End Sub
 
-        Public ReadOnly Property Identifier() As String
-            Get
-                Return _identifier
-            End Get
-        End Property
+        Public ReadOnly Property Identifier As String
 
     End Class
 

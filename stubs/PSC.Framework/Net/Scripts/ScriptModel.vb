@@ -53,56 +53,32 @@ Namespace Net.Scripts
     Public Class ScriptException
         Inherits Exception
 
-        Private ReadOnly _action As ActionEntity
-
         Public Sub New(ByVal action As ActionEntity)
             MyBase.New(String.Format("The {0} action ""{1}"" failed.", action.Service, action.Request))
-            _action = action
+            Me.Action = action
         End Sub
 
-        Public ReadOnly Property Action() As ActionEntity
-            Get
-                Return _action
-            End Get
-        End Property
+        Public ReadOnly Property Action As ActionEntity
 
     End Class
 
     Public Class ActionExecutionEventArgs
         Inherits EventArgs
 
-        Private ReadOnly _device As INetDevice
-        Private ReadOnly _action As ActionEntity
-        Private ReadOnly _exception As Exception
-
         Public Sub New(ByVal device As INetDevice, ByVal action As ActionEntity)
             Me.New(device, action, Nothing)
         End Sub
 
         Public Sub New(ByVal device As INetDevice, ByVal action As ActionEntity, ByVal exception As Exception)
-            _device = device
-            _action = action
-            _exception = exception
+            Me.Device = device
+            Me.Action = action
+            Me.Exception = exception
         End Sub
 
-        Public ReadOnly Property Device() As INetDevice
-            Get
-                Return _device
-            End Get
-        End Property
-
-        Public ReadOnly Property Action() As ActionEntity
-            Get
-                Return _action
-            End Get
-        End Property
-
+        Public ReadOnly Property Device As INetDevice
+        Public ReadOnly Property Action As ActionEntity
         ''' <summary>Nothing when the action went well.</summary>
-        Public ReadOnly Property Exception() As Exception
-            Get
-                Return _exception
-            End Get
-        End Property
+        Public ReadOnly Property Exception As Exception
 
     End Class
 
@@ -111,33 +87,15 @@ Namespace Net.Scripts
     Public Class StatusChangedEventArgs
         Inherits EventArgs
 
-        Private ReadOnly _eventType As Integer
-        Private ReadOnly _device As INetDevice
-        Private ReadOnly _exception As Exception
-
         Public Sub New(ByVal eventType As Integer, ByVal device As INetDevice, ByVal exception As Exception)
-            _eventType = eventType
-            _device = device
-            _exception = exception
+            Me.EventType = eventType
+            Me.Device = device
+            Me.Exception = exception
         End Sub
 
-        Public ReadOnly Property EventType() As Integer
-            Get
-                Return _eventType
-            End Get
-        End Property
-
-        Public ReadOnly Property Device() As INetDevice
-            Get
-                Return _device
-            End Get
-        End Property
-
-        Public ReadOnly Property Exception() As Exception
-            Get
-                Return _exception
-            End Get
-        End Property
+        Public ReadOnly Property EventType As Integer
+        Public ReadOnly Property Device As INetDevice
+        Public ReadOnly Property Exception As Exception
 
     End Class
 
