@@ -149,6 +149,13 @@ Partial Public Class ExportCountryWindow
         ' These stay disabled until a category enables them in SetComboBoxEnabled.
         Me.CountryComboBox.Enabled = False
         Me.CityComboBox.Enabled = False
+        Dim categories As New List(Of KeyValuePair(Of String, Integer))
+        For Each category As ExportSetting In [Enum].GetValues(GetType(ExportSetting))
+            categories.Add(New KeyValuePair(Of String, Integer)(category.ToString(), category))
+        Next
+        Me.CategoryComboBox.DataSource = categories
+        Me.CategoryComboBox.DisplayMember = "Key"
+        Me.CategoryComboBox.ValueMember = "Value"
     End Sub
 
 #End Region

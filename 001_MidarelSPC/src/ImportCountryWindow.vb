@@ -188,8 +188,9 @@ Public Class ImportCountryWindow
         If country Is Nothing Then city = Nothing
 
         ' If the country exists but the typed city does not, a new city is added to it. If neither
-        ' exists, a new country holding the new city is built. If both exist, the user must
-        ' confirm with message 402, and Cancel returns before the file is read.
+        ' exists, a new country holding the new city is built, and added to the countries once the
+        ' file has been read. If both exist, the user must confirm with message 402, and Cancel
+        ' returns before the file is read; OK replaces the city's records.
         If country IsNot Nothing And city Is Nothing Then
             '※箇所
             city = New CityInformationEntity(CityComboBox.Text)
@@ -216,6 +217,7 @@ Public Class ImportCountryWindow
         ' EndInvoke rethrows any exception raised inside Import, such as the header check failing.
         ' The click handler then reports it, and the country data is not written.
         method.EndInvoke(iResult)
+        If CountryComboBox.SelectedValue Is Nothing Then Parameter.Countries.Add(country)
 
         Dim m As CountryInformationManager = New CountryInformationManager
         m.Write(Parameter.Countries)
@@ -264,6 +266,7 @@ Public Class ImportCountryWindow
         End If
         Throw New ApplicationException(MessageManager.GetMessage(403))
 OK:
+        items.Records.Clear()
         ' 8760 is 365 × 24, one reading per hour of a non-leap year. Data rows 1 to 8760 follow
         ' the header in row 0, so the sheet needs 8761 rows.
         Dim max As Integer = 8760

@@ -21,7 +21,14 @@ Public Class ParameterManager
     End Function
 
     Public Sub Write(ByVal entity As SPC.Entity.Parameter)
+        Dim countryInformationManager As New CountryInformationManager
+        countryInformationManager.Write(entity.Countries)
 
+        Dim constantManager As New ConstantManager
+        constantManager.Write(entity.Constant)
+
+        Dim modelManager As New ModelManager
+        modelManager.Write(entity.Models)
     End Sub
 End Class
 End Namespace
