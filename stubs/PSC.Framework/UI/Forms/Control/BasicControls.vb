@@ -48,8 +48,42 @@ Namespace UI.Forms.Control
         Inherits ComboBox
     End Class
 
+    ''' <summary>A progress bar that shows its Text over the bar.</summary>
     Public Class BasicProgressBar
         Inherits ProgressBar
+
+        Public Sub New()
+            SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer, True)
+        End Sub
+
+        Public Overrides Property Text() As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                MyBase.Text = value
+                Invalidate()
+            End Set
+        End Property
+
+        Public Shadows Property Value() As Integer
+            Get
+                Return MyBase.Value
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Value = value
+                Invalidate()
+            End Set
+        End Property
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            Dim bounds As Rectangle = Me.ClientRectangle
+            e.Graphics.Clear(Me.BackColor)
+            e.Graphics.FillRectangle(SystemBrushes.Highlight, 0, 0, bounds.Width * (Value - Minimum) \ Math.Max(Maximum - Minimum, 1), bounds.Height)
+            e.Graphics.DrawRectangle(SystemPens.ControlDark, 0, 0, bounds.Width - 1, bounds.Height - 1)
+            TextRenderer.DrawText(e.Graphics, Me.Text, Me.Font, bounds, Me.ForeColor)
+        End Sub
+
     End Class
 
     Public Class ColumnCompare
