@@ -503,9 +503,10 @@ Public Class CalculateWindow
 		If patternNo = 0 Then
 			If _project.Patterns Is Nothing Then
 				_project.Patterns = New Entity.PatternCollection
-			Else
-				patternNo = _project.Patterns.Count - 1
+				' Slot 0 stands for "[New]" and is never listed, so it holds an empty pattern.
+				_project.Patterns.Add(New Entity.PatternEntity())
 			End If
+			patternNo = _project.Patterns.Count
 			pattern = New Entity.PatternEntity()
 			_project.Patterns.Add(pattern)
 		Else
