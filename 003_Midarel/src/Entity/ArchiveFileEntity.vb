@@ -42,7 +42,7 @@ Namespace Entity
                 Add(New ArchiveFileEntry(fi.FullName, level))
             Next fi
             For Each FolderInfo As DirectoryInfo In di.GetDirectories(folderPattern)
-                AddAllFiles(FolderInfo.FullName, level + 1)
+                AddAllFiles(FolderInfo.FullName, level + 1, filePattern, True, folderPattern)
             Next
         End Sub
 
@@ -229,8 +229,7 @@ Namespace Entity
         End Sub
 
         ''' <summary>
-        ''' Name is left unset here. Length arrives as Integer, so it cannot exceed
-        ''' Integer.MaxValue.
+        ''' Length arrives as Integer, so it cannot exceed Integer.MaxValue.
         ''' </summary>
         Public Sub New(ByVal path As String, ByVal level As Integer, ByVal attribute As System.IO.FileAttributes, ByVal lastWriteTime As System.DateTime, ByVal length As Integer)
             _fullName = path
@@ -238,6 +237,7 @@ Namespace Entity
             _attributes = attribute
             _lastWriteTime = lastWriteTime
             _length = length
+            _name = GetEntryName(path)
         End Sub
 
         ''' <summary>

@@ -459,7 +459,7 @@ Public Class EquipmentEntity
 
 #Region " IEquatable Members "
     Public Overloads Function Equals(ByVal other As EquipmentEntity) As Boolean Implements IEquatable(Of EquipmentEntity).Equals
-
+        Return other IsNot Nothing AndAlso Me.CompareTo(other) = 0
     End Function
 #End Region
 End Class

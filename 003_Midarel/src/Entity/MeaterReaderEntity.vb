@@ -34,25 +34,31 @@ Namespace Entity
 
         ''' <summary>
         ''' Zero or negative shows as empty text, so an unset day prints blank. For example, Day(0)
-        ''' = 15 gives "15".
+        ''' = 15 gives "15". Setting text that is not a number sets 0.
         ''' </summary>
-        Public ReadOnly Property Day1() As String
+        Public Property Day1() As String
             Get
                 Dim result As String = String.Empty
                 If Me.Day(0) > 0 Then result = (Me.Day(0)).ToString()
                 Return result
             End Get
+            Set(ByVal value As String)
+                Integer.TryParse(value, Me.Day(0))
+            End Set
         End Property
 
         ''' <summary>
         ''' Same rule as Day1, applied to Day(1).
         ''' </summary>
-        Public ReadOnly Property Day2() As String
+        Public Property Day2() As String
             Get
                 Dim result As String = String.Empty
                 If Me.Day(1) > 0 Then result = (Me.Day(1)).ToString()
                 Return result
             End Get
+            Set(ByVal value As String)
+                Integer.TryParse(value, Me.Day(1))
+            End Set
         End Property
 
 #End Region

@@ -19,6 +19,8 @@ Public Class ReportFactory
     Select Case type.ToLower
       Case "lastpulse"
         report = New LastPulseEntity(reportType)
+      Case "meaterreader"
+        report = New MeaterReaderEntity With {.ReportType = reportType}
       Case "operation"
         report = New OperationEntity(reportType)
       Case "outdoorheater"

@@ -38,7 +38,7 @@ Namespace File
 
         ''' <summary>
         ''' When stream is Nothing and the file exists, the whole file is read into memory. When the
-        ''' file is missing, the reader is handed Nothing.
+        ''' file is missing, Nothing is returned.
         ''' </summary>
         Public Function CreateFileStream(ByVal reportType As ReportType, ByVal path As String, ByVal stream As Stream) As AbstractFileStream
             Dim result As AbstractFileStream = Nothing
@@ -46,6 +46,7 @@ Namespace File
             If stream Is Nothing AndAlso System.IO.File.Exists(path) Then
                 stream = New MemoryStream(System.IO.File.ReadAllBytes(path))
             End If
+            If stream Is Nothing Then Return Nothing
 
             ' Matching ignores case, so "a.RP_" selects the same reader as "a.rp_". An unknown
             ' extension returns Nothing.

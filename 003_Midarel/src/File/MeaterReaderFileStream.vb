@@ -69,6 +69,7 @@ Namespace File
                 ' is filled, it still gets Month 3.
                 If entity.Year <> 0 Then collection.Items.Add(entity)
             End While
+            Return readByts
 
         End Function
 

@@ -32,7 +32,7 @@ Public Class ReportFileManager
   ''' </summary>
   Public Function Read(ByVal path As String, ByVal reportType As ReportType, ByVal sourceType As String, ByVal isHeaderOnly As Boolean) As ReportCollection
 
-    Dim collection As New ReportCollection
+    Dim collection As ReportCollection = If(String.Equals(sourceType, "MeaterReader"), New MeaterReaderCollection, New ReportCollection)
     Dim template As TemplateEntity = Templates.GetTemplate(sourceType)
     Dim encoding As Encoding = template.Encoding
     ' The template's UTF-8 encoding is swapped for one without a byte order mark, the same as in
@@ -105,8 +105,8 @@ Public Class ReportFileManager
           End If
           ReflectionUtils.SetPropertyValue( _
               value, _
-              ConvertValue(data(index), field.Type), _
-              item)
+              item, _
+              ConvertValue(data(index), field.Type))
         Next
         collection.Items.Add(item)
       End While
@@ -197,7 +197,7 @@ Public Class ReportFileManager
 
           argument(index) = ReflectionUtils.GetPropertyValue(value, collection)
           If params IsNot Nothing AndAlso params.Length > 1 Then
-            ManufactureParameter(params(1), argument(index).ToString, field.SubValue, False)
+            ManufactureParameter(params(1), argument(index), field.SubValue, False)
           End If
         Next
         Dim head As String = String.Format(template.Items.GetFormatValue(FormatAreas.Header, "-1"), argument)
