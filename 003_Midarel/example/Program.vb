@@ -51,6 +51,7 @@ Module Program
 
         ReadCatalogues()
         ConvertReports(Path.Combine(Path.GetTempPath(), "midarel-reports"))
+        Commands.Run()
     End Sub
 
     ''' <summary>

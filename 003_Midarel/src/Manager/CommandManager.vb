@@ -221,7 +221,7 @@ Namespace Manager
                                     'ここで接続できないエラーを格納すれば状態遷移のメソッドインバークができる
                                 Catch ex As Exception
                                     If Not current.IgnoreException Then
-                                        OnActionExecution(server, current, Nothing)
+                                        OnActionExecution(server, current, ex)
                                     End If
 
                                     If current.Response.ToLower = "false" Then
@@ -573,7 +573,7 @@ Namespace Manager
                     OnProcessStateChange(ProcessState.Completed, _messages("Complete"))
             Catch ex As Exception
                 ' デバイスデータ取得例外, FTPコネクション例外, Tccj製例外, FTPアクション例外.
-                TraceWrite(Nothing, ex)
+                TraceWrite(If(TypeOf ex Is ScriptException, DirectCast(ex, ScriptException).Action, Nothing), ex)
                 OnProcessStateChange(ProcessState.Error, ex)
                 Throw
             Finally
@@ -585,12 +585,6 @@ Namespace Manager
                 End Try
                 Try
                     If telnetClient.Connected Then telnetClient.Close()
-                Catch
-                End Try
-                Try
-                    ' The process is disposed at the end of every run, whether the run succeeded
-                    ' or failed.
-                    If _process IsNot Nothing Then _process.Dispose()
                 Catch
                 End Try
             End Try
