@@ -68,7 +68,7 @@ Module Program
         Dim model As EquipmentEntity = New EquipmentManager().Read(50)
         Console.WriteLine("Equipment 50 Hz: indoor {0} / {1} ({2} HP); outdoor {3} / {4}, {5} = {6} HP",
                           model.GetIndoorModel(1).Name, model.GetIndoorCapacity(1, 2).Name, model.GetIndoorCapacity(1, 2).HorsePower,
-                          model.GetOutdoorModel(2).Name, model.GetOutdoorCapacity(2, 2).Name, "MMY-MAP0806", model.GetOutdoorCapacity(2, "MMY-MAP0806").HorsePower)
+                          model.GetOutdoorModel(2).Name, model.GetOutdoorCapacity(2, 2).Name, "OU-080", model.GetOutdoorCapacity(2, "OU-080").HorsePower)
         Console.WriteLine("  joint {0}, T-shape for 10 HP {1}, FS {2}, PMV for rank 009 {3}, controller {4}, system {5}, parameter 3841 EPC {6}",
                           model.GetJointModel(1).Name, model.GetTShapeModel(2, 10).Name, model.GetFSModel(1).Name, model.GetPMVModel("009").Name,
                           model.GetControllerModel(1).Name, model.GetSystemModel(SystemTypes.TouchScreen, 1).ModelName, String.Join(" ", model.GetParameterTable(3841).Epc))
