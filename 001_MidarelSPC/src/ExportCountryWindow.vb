@@ -265,14 +265,11 @@ Partial Public Class ExportCountryWindow
     End Sub
 
     ''' <summary>
-    ''' Runs on the worker when Export has ended, well or not: closes the progress dialog on the UI
-    ''' thread once it is on screen, so that ShowDialog returns and EndInvoke reports the result.
+    ''' Runs on the worker when Export has ended, well or not: the progress dialog closes, so that
+    ''' ShowDialog returns and EndInvoke reports the result.
     ''' </summary>
     Private Sub ExportCallback(ByVal ar As IAsyncResult)
-        Do Until _progress.IsHandleCreated AndAlso _progress.Visible
-            Threading.Thread.Sleep(10)
-        Loop
-        _progress.BeginInvoke(New MethodInvoker(AddressOf _progress.Close))
+        _progress.CloseWhenShown()
     End Sub
 
     Private Sub Export(ByVal fileName As String, ByVal items As Dictionary(Of String, Entity.CityInformationEntity))

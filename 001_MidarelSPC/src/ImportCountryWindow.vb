@@ -233,14 +233,11 @@ Public Class ImportCountryWindow
     End Sub
 
     ''' <summary>
-    ''' Runs on the worker when Import has ended, well or not: closes the progress dialog on the UI
-    ''' thread once it is on screen, so that ShowDialog returns and EndInvoke reports the result.
+    ''' Runs on the worker when Import has ended, well or not: the progress dialog closes, so that
+    ''' ShowDialog returns and EndInvoke reports the result.
     ''' </summary>
     Private Sub ImportCallback(ByVal ar As IAsyncResult)
-        Do Until _progress.IsHandleCreated AndAlso _progress.Visible
-            Threading.Thread.Sleep(10)
-        Loop
-        _progress.BeginInvoke(New MethodInvoker(AddressOf _progress.Close))
+        _progress.CloseWhenShown()
     End Sub
 
     '※箇所

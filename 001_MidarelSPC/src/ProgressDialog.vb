@@ -27,6 +27,17 @@ Public Class ProgressDialog
         End Set
     End Property
 
+    ''' <summary>
+    ''' Called from a worker when its work has ended: closes the dialog on the UI thread once it is
+    ''' on screen, so that ShowDialog returns.
+    ''' </summary>
+    Public Sub CloseWhenShown()
+        Do Until IsHandleCreated AndAlso Visible
+            Threading.Thread.Sleep(10)
+        Loop
+        BeginInvoke(New MethodInvoker(AddressOf Close))
+    End Sub
+
     Private Delegate Sub ChangeProgressDelegate(ByVal value As Integer)
 
     Private Sub ChangeProgress(ByVal value As Integer)
