@@ -187,14 +187,14 @@ Public Class ImportCountryWindow
         'if コンボボックスに存在する
         If country Is Nothing Then city = Nothing
 
-        ' If the country exists but the typed city does not, a new city is added to it. If neither
-        ' exists, a new country holding the new city is built, and added to the countries once the
-        ' file has been read. If both exist, the user must confirm with message 402, and Cancel
-        ' returns before the file is read; OK replaces the city's records.
+        ' If the country exists but the typed city does not, a new city is built, and added to it
+        ' once the file has been read. If neither exists, a new country holding the new city is
+        ' built, and added to the countries once the file has been read. If both exist, the user
+        ' must confirm with message 402, and Cancel returns before the file is read; OK replaces
+        ' the city's records.
         If country IsNot Nothing And city Is Nothing Then
             '※箇所
             city = New CityInformationEntity(CityComboBox.Text)
-            country.Cities.Add(city)
         ElseIf country Is Nothing And city Is Nothing Then
             country = New CountryInformationEntity
             country.Name = CountryComboBox.Text
@@ -217,7 +217,11 @@ Public Class ImportCountryWindow
         ' EndInvoke rethrows any exception raised inside Import, such as the header check failing.
         ' The click handler then reports it, and the country data is not written.
         method.EndInvoke(iResult)
-        If CountryComboBox.SelectedValue Is Nothing Then Parameter.Countries.Add(country)
+        If CountryComboBox.SelectedValue Is Nothing Then
+            Parameter.Countries.Add(country)
+        ElseIf CityComboBox.SelectedValue Is Nothing Then
+            country.Cities.Add(city)
+        End If
 
         Dim m As CountryInformationManager = New CountryInformationManager
         m.Write(Parameter.Countries)

@@ -81,6 +81,7 @@ Module Commands
 
         <Invoke("list")>
         Private Sub OnList(ByVal args() As Object)
+            If args.Length < 2 Then Return
             For Each line As String In DirectCast(args(1), Listing)
                 Console.WriteLine("      " & line)
             Next

@@ -132,6 +132,7 @@ Public Class ReportFileTests
     <Fact>
     Public Sub VersionLogAndActualTextFollowTheirTemplates()
         Dim version As String = Path.Combine(_work, "version.txt")
+        IO.File.WriteAllText(version, New String("x"c, 200))
         Using stream As New VersionStream(version, SystemTypes.Seemas)
             stream.Write(New ServerEntity With {.Version = "V2.01", .Release = New Date(2024, 3, 15)})
         End Using
@@ -143,6 +144,7 @@ Public Class ReportFileTests
         Assert.Equal(New Date(2024, 3, 15), server.Release)
 
         Dim log As String = Path.Combine(_work, "transfer.log")
+        IO.File.WriteAllText(log, New String("x"c, 200))
         Using stream As New LogStream(log, SystemTypes.Seemas)
             stream.Write(New LogCollection() From {New LogEntity With {.FileName = "a.rp_", .Size = 108, .IsSuccess = True}})
         End Using

@@ -120,11 +120,13 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
-    Public Sub ImportOfOtherHeadersShows403AndSavesNothing()
-        Dim parameter As New Parameter With {.Countries = New CountryInformationCollection}
+    Public Sub ImportOfOtherHeadersShows403AndAddsNothing()
+        Dim parameter As New Parameter With {.Countries = New CountryInformationCollection From {New CountryInformationEntity("Land A")}}
 
         Assert.Equal({Message(403)}, Import(parameter, MakeBook("Temperature", 0), "Testland", "Alpha"))
-        Assert.Empty(parameter.Countries)
+        Assert.Equal({Message(403)}, Import(parameter, MakeBook("Temperature", 0), "Land A", "Badtown"))
+        Assert.Equal({"Land A"}, parameter.Countries.Select(Function(c) c.Name))
+        Assert.Empty(Country(parameter, "Land A").Cities)
         Assert.Equal(_saved, File.ReadAllText(_countryFile))
     End Sub
 

@@ -10,7 +10,8 @@ Public Class StartTests
     Public Sub ParameterManagerReadsTheShippedFiles()
         Dim param As Parameter = New ParameterManager().Read()
 
-        Assert.Empty(param.Countries)
+        Assert.Equal("Sample", param.Countries(0).Cities(0).Name)
+        Assert.Equal(8760, param.Countries(0).Cities(0).Records.Count)
         Assert.Equal(0, param.Constant.Coefficients(0).No)
         Assert.Contains(param.Constant.Cools.ToArray(), Function(t) t.Start = 21 AndAlso t.Outside = 35 AndAlso t.Enabled)
         Assert.Contains(param.Constant.Heats.ToArray(), Function(t) t.Start = 21 AndAlso t.Outside = 0 AndAlso t.Enabled)

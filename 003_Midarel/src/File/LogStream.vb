@@ -87,6 +87,8 @@ Namespace File
             Dim textEncoding As Encoding = _template.Encoding
 
             _template.Items.Sort()
+            ' The file is opened without truncation for Read; Write cuts it to what it writes.
+            _baseStream.SetLength(0)
 
             Using sw As StreamWriter = New StreamWriter(_baseStream, textEncoding)
                 ' The Body format keyed "-1" is a composite format string. Splitting it on "{"

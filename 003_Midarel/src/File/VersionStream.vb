@@ -30,7 +30,8 @@ Namespace File
         ''' </summary>
         ''' <param name="fileName">带路径的文件名</param>
         Public Sub New(ByVal fileName As String, ByVal systemType As SystemTypes)
-            ' An existing file is opened without truncation, and a missing file is created empty.
+            ' An existing file is opened without truncation, so that Read sees it, and a missing
+            ' file is created empty. Write cuts the stream to what it writes.
             _baseStream = New FileStream(fileName, FileMode.OpenOrCreate, FileAccess.ReadWrite)
 
             Dim templates As TemplateCollection
@@ -95,6 +96,7 @@ Namespace File
         Public Sub Write(ByVal server As ServerEntity)
             Dim encoding As System.Text.Encoding = _template.Encoding
             _template.Items.Sort()
+            _baseStream.SetLength(0)
             ' Disposing the writer flushes the text and closes _baseStream.
             Using writer As IO.StreamWriter = New IO.StreamWriter(_baseStream, encoding)
                 ' The body format under key "-1" is a String.Format pattern. Splitting on "{" only
