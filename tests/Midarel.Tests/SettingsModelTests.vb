@@ -43,6 +43,10 @@ Public Class SettingsModelTests
         ' A window that starts before midnight catches a time on the evening before.
         s.ProhibitedTime = {"00:05", "", "", "", ""}
         Assert.True(s.IsProhibitedTime("10-0", "23:58"))
+        ' A window that ends after midnight catches a time early the next day.
+        s.ProhibitedTime = {"23:55", "", "", "", ""}
+        Assert.True(s.IsProhibitedTime("0-20", "00:05"))
+        Assert.False(s.IsProhibitedTime("0-20", "00:16"))
     End Sub
 
     <Fact>
@@ -57,6 +61,38 @@ Public Class SettingsModelTests
         Assert.Equal("02:21", s.BackupSchedule(2).ToString())
         Assert.Equal(1, s.BackupSchedule(2).No)
         Assert.Equal("00:00", s.DownloadSchedule(0).ToString())
+        s.ProhibitedTime = {"23:55", "", "", "", ""}
+        s.SetDefaultSchedule("0-20")
+        Assert.Equal("00:16", s.DownloadSchedule(0).ToString())
+    End Sub
+
+    <Fact>
+    Public Sub CountsOnlyChannelsOfTheAskedFunction()
+        Dim settings As New Settings()
+        settings.SystemSetting.IntegrationServer = Permissions.NotAllowed
+        settings.ServerSettings.Add(New ServerSetting() With {.DigitalIOCount = 1})
+        Dim channels As Channel() = settings.WebServerSetting.DigitalIOInterface(0).Channels
+        channels(0).IOFunction = IOFunctions.FireAlarm
+        channels(1).IOFunction = IOFunctions.DoorLock
+        channels(2).IOFunction = IOFunctions.DoorLock
+        Assert.Equal(2, settings.GetChannelSerialNo(3, IOFunctions.DoorLock))
+        Assert.Equal(1, settings.GetChannelSerialNo(1, IOFunctions.FireAlarm))
+    End Sub
+
+    <Fact>
+    Public Sub IndoorUnitsAddedAndNumberedThroughTheZone()
+        Dim zone As New ZoneComposite("Building")
+        Dim settings As New Settings() With {.ZoneSetting = zone}
+        Dim indoor As New IndoorSetting() With {.UnitType = UnitTypes.SMMS}
+        settings.IndoorSettings.Add(indoor)
+        Assert.Same(indoor, Assert.Single(zone.Children))
+        Dim equipment As New EquipmentEntity()
+        equipment.Outdoor.Add(New OutdoorModel() With {.No = UnitTypes.SMMS})
+        equipment.Outdoor(0).Capacity.Add(New OutdoorCapacity() With {.No = 1})
+        Dim outdoors As New OutdoorSettingCollection()
+        outdoors.Add(New OutdoorSetting() With {.No = 3, .LocalSerialNo = 1, .UnitType = UnitTypes.SMMS, .CapacityNo = 1, .ModelNo = 1})
+        zone.SetOutdoorLocalSerialNo(outdoors, equipment)
+        Assert.Equal(1, indoor.OutdoorLocalSerialNo)
     End Sub
 
     <Fact>

@@ -76,7 +76,7 @@ Namespace Entity
         Public Function CloneableClone() As Object Implements System.ICloneable.Clone
             Dim Obj = New ControllerBuildInSetting()
             With Obj
-                .IOInterface = Me._ioInterface
+                .IOInterface = Me._ioInterface.Clone()
                 ' The array is rebuilt and each element cloned, so the copy shares neither the
                 ' array nor its elements.
                 Dim count As Integer = Me._pulseInterface.Length - 1

@@ -135,9 +135,9 @@ Namespace Entity
             End If
             ' And is used rather than AndAlso, so every comparison runs even after one has failed.
             ' Keep this property list in step with GetHashCode.
-            Return Me.No.Equals(other.No) And Me.Name.Equals(other.Name) _
-                And Me.MaxConnect.Equals(other.MaxConnect) And Me.Image.Equals(other.Image) _
-                And Me.Metafile.Equals(other.Metafile)
+            Return Me.No.Equals(other.No) And String.Equals(Me.Name, other.Name) _
+                And Me.MaxConnect.Equals(other.MaxConnect) And String.Equals(Me.Image, other.Image) _
+                And String.Equals(Me.Metafile, other.Metafile)
         End Function
 
         ''' <summary>
@@ -148,8 +148,8 @@ Namespace Entity
         Public Overrides Function GetHashCode() As Integer
             ' XORs the hashes of exactly the properties Equals compares, so equal models always
             ' hash alike.
-            Return Me.No.GetHashCode() Xor Me.Name.GetHashCode() Xor Me.MaxConnect.GetHashCode _
-                        Xor Me.Image.GetHashCode() Xor Me.Metafile.GetHashCode()
+            Return Me.No.GetHashCode() Xor If(Me.Name, "").GetHashCode() Xor Me.MaxConnect.GetHashCode _
+                        Xor If(Me.Image, "").GetHashCode() Xor If(Me.Metafile, "").GetHashCode()
         End Function
 
         ''' <summary>

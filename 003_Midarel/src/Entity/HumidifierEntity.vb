@@ -123,7 +123,7 @@ Public Class HumidifierEntity
                (Me.Name.Equals(other.Name)) And _
                (Me.Image.Equals(other.Image)) And _
                (Me.Metafile.Equals(other.Metafile)) And _
-               (Me.CapacityRank.Equals(other.CapacityRank))
+               (Me.CapacityRank.SequenceEqual(other.CapacityRank))
     End Function
 
     ''' <summary>ハッシュコード取得</summary>
@@ -133,7 +133,7 @@ Public Class HumidifierEntity
                (Me.Name.GetHashCode) And _
                (Me.Image.GetHashCode) And _
                (Me.Metafile.GetHashCode) And _
-               (Me.CapacityRank.GetHashCode)
+               (Me.CapacityRank.Count.GetHashCode)
     End Function
 
     ''' <summary>ノードの内容が等しいならTrueを返す</summary>

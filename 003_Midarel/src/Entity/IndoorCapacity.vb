@@ -348,7 +348,7 @@ Public Class IndoorCapacity
                (Me.UnitType.Equals(other.UnitType)) And _
                (Me.Name.Equals(other.Name)) And _
                (Me.OutdoorNo.Equals(other.OutdoorNo)) And _
-               (Me.CombinedModel.Equals(other.CombinedModel)) And _
+               (Me.CombinedModel.SequenceEqual(other.CombinedModel)) And _
                (Me.CapacityRank.Equals(other.CapacityRank)) And _
                (Me.HorsePower.Equals(other.HorsePower)) And _
                (Me.PowerConsumption.Equals(other.PowerConsumption)) And _
@@ -361,7 +361,7 @@ Public Class IndoorCapacity
                (Me.AirFlowVolume.Equals(other.AirFlowVolume)) And _
                (Me.Image.Equals(other.Image)) And _
                (Me.Metafile.Equals(other.Metafile)) And _
-               (Me.OperationMode.Equals(other.OperationMode)) And _
+               (Me.OperationMode.SequenceEqual(other.OperationMode)) And _
                (Me.MaxTemperature.Equals(other.MaxTemperature)) And _
                (Me.MinTemperature.Equals(other.MinTemperature))
 
@@ -375,7 +375,7 @@ Public Class IndoorCapacity
                (Me.UnitType.GetHashCode) Xor _
                (Me.Name.GetHashCode) Xor _
                (Me.OutdoorNo.GetHashCode) Xor _
-               (Me.CombinedModel.GetHashCode) Xor _
+               (Me.CombinedModel.Count.GetHashCode) Xor _
                (Me.CapacityRank.GetHashCode) Xor _
                (Me.HorsePower.GetHashCode) Xor _
                (Me.PowerConsumption.GetHashCode) Xor _
@@ -388,7 +388,7 @@ Public Class IndoorCapacity
                (Me.AirFlowVolume.GetHashCode) Xor _
                (Me.Image.GetHashCode) Xor _
                (Me.Metafile.GetHashCode) Xor _
-               (Me.OperationMode.GetHashCode) Xor _
+               (Me.OperationMode.Count.GetHashCode) Xor _
                (Me.MaxTemperature.GetHashCode) Xor _
                (Me.MinTemperature.GetHashCode)
     End Function

@@ -367,7 +367,7 @@ Public Class IndoorSetting
     End Property
 
     Private _returnSetting As Integer = 0
-    <System.ComponentModel.DefaultValue(1)> _
+    <System.ComponentModel.DefaultValue(0)> _
     Public Property ReturnSetting() As Integer
         Get
             Return _returnSetting
@@ -466,7 +466,7 @@ Public Class IndoorSetting
     End Property
 
     Private _branch As Integer = 0
-    <System.ComponentModel.DefaultValue(1)> _
+    <System.ComponentModel.DefaultValue(0)> _
     Public Property Branch() As Integer
         Get
             Return _branch

@@ -35,10 +35,8 @@ Public Class IndoorSettingCollection
         End Set
     End Property
 
-    ''' <summary>
-    ''' Add changes only the filtered list, so the unit does not appear in the base list.
-    ''' </summary>
     Public Sub Add(ByVal item As IndoorSetting)
+        m_BaseCollection.Add(item)
         m_IndoorCollection.Add(item)
     End Sub
 

@@ -238,7 +238,7 @@ Namespace Entity
                          And Me.CoolingCapacity.Equals(other.CoolingCapacity) _
                          And Me.HeatingCapacity.Equals(other.HeatingCapacity) _
                          And Me.MaxConnection.Equals(other.MaxConnection) _
-                         And Me.CombinedModel.Equals(other.CombinedModel) _
+                         And Me.CombinedModel.SequenceEqual(other.CombinedModel) _
                          And Me.Heater1.Equals(other.Heater1) _
                          And Me.Heater2.Equals(other.Heater2) _
                          And Me.Heater3.Equals(other.Heater3) _
@@ -258,7 +258,7 @@ Namespace Entity
                      Me.CoolingCapacity.GetHashCode() Xor _
                      Me.HeatingCapacity.GetHashCode() Xor _
                      Me.MaxConnection.GetHashCode() Xor _
-                     CombinedModel.GetHashCode() Xor _
+                     CombinedModel.Count.GetHashCode() Xor _
                      Me.Heater1.GetHashCode() Xor _
                      Me.Heater2.GetHashCode() Xor _
                      Me.Heater3.GetHashCode() Xor _

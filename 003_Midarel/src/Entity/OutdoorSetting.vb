@@ -473,7 +473,7 @@ Namespace Entity
         ''' <value></value>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        <DefaultValue(1)> _
+        <DefaultValue(0)> _
         Public Property Branch() As Integer
             Get
                 Return _branch

@@ -96,18 +96,18 @@ Namespace Entity
             End If
 
             Return Me.No.Equals(other.No) _
-                         And Me.Name.Equals(other.Name) _
+                         And String.Equals(Me.Name, other.Name) _
                          And Me.Wireless.Equals(other.Wireless) _
-                         And Me.Images.Equals(other.Images) _
-                         And Me.Metafiles.Equals(other.Metafiles)
+                         And Me.Images.SequenceEqual(other.Images) _
+                         And Me.Metafiles.SequenceEqual(other.Metafiles)
         End Function
 
         Public Overrides Function GetHashCode() As Integer
             Return Me.No.GetHashCode() Xor _
-                     Me.Name.GetHashCode() Xor _
+                     If(Me.Name, "").GetHashCode() Xor _
                      Me.Wireless.GetHashCode() Xor _
-                     Me.Images.GetHashCode() Xor _
-                     Me.Metafiles.GetHashCode()
+                     Me.Images.Count.GetHashCode() Xor _
+                     Me.Metafiles.Count.GetHashCode()
         End Function
 
         ''' <summary>

@@ -685,6 +685,8 @@ Public Class ServerEntity
           '*** 日付変更をまたぐ時間
           If target.Subtract(startTime).Days > 0 Then
             target = target.AddDays(-1)
+          ElseIf finalTime.Subtract(target).Days > 0 Then
+            target = target.AddDays(1)
           End If
           ' The first matching slot decides.
           If startTime <= target AndAlso target <= finalTime Then Return True
@@ -855,9 +857,11 @@ Public Class ServerEntity
               Dim target As Date = Date.Parse(value)
               Dim startTime As Date = Date.Parse(Me._prohibitedTime(j)).AddMinutes(-start)
               Dim finalTime As Date = Date.Parse(Me._prohibitedTime(j)).AddMinutes(final)
-              ' Same previous-day shift as in IsProhibitedTime.
+              ' Same previous-day and next-day shifts as in IsProhibitedTime.
               If target.Subtract(startTime).Days > 0 Then
                 target = target.AddDays(-1)
+              ElseIf finalTime.Subtract(target).Days > 0 Then
+                target = target.AddDays(1)
               End If
               If startTime <= target AndAlso target <= finalTime Then
                 ' A schedule of 02:05 in the window 01:50-02:20 becomes "02:21". A window ending

@@ -367,9 +367,8 @@ Public Class Settings : Implements ICloneable
             For ifno As Integer = 0 To ifs.Count - 1
                 Dim interfaceSetting As RelayInterface = ifs(ifno)
                 For chelement As Integer = 0 To interfaceSetting.Channels.Length - 1
-                    ' Every channel with any function other than None advances the serial,
-                    ' whatever ioFunction was asked for.
-                    If interfaceSetting.Channels(chelement).IOFunction = IOFunctions.None Then Continue For
+                    ' Only channels with the function asked for advance the serial.
+                    If interfaceSetting.Channels(chelement).IOFunction <> ioFunction Then Continue For
                     Dim ch As Integer
                     ' The position is built from the index in the servers list, not from
                     ' server.No, with 4 interfaces per server and 8 channels per interface. For
@@ -558,6 +557,7 @@ Public Class Settings : Implements ICloneable
         Dim setting As New Settings()
         With setting
             .ProductName = Me.ProductName
+            .CountryType = Me.CountryType
             .SystemType = Me.SystemType
             .Outline = Me.Outline
             .Frequency = Me.Frequency
@@ -573,6 +573,12 @@ Public Class Settings : Implements ICloneable
             .ZoneSetting = DirectCast(Me.ZoneSetting.Clone(), ZoneComposite)
             .LevelSetting = Me.LevelSetting.Clone()
             .DemandCollection = Me._demandCollection.Clone()
+            .ControllerBuildInSetting = Me.ControllerBuildInSetting.Clone()
+            .IOKitSettings.AddRange(Me._ioKitSettings.Clone())
+            .ZoneNameSetting.FloorNames.AddRange(Me.ZoneNameSetting.FloorNames.Select(Function(n) n.Clone()))
+            .ZoneNameSetting.TenantNames.AddRange(Me.ZoneNameSetting.TenantNames.Select(Function(n) n.Clone()))
+            .ZoneNameSetting.AreaNames.AddRange(Me.ZoneNameSetting.AreaNames.Select(Function(n) n.Clone()))
+            .ZoneNameSetting.MonthlyReportTenants.AddRange(Me.ZoneNameSetting.MonthlyReportTenants.Select(Function(n) n.Clone()))
             .MailSetting = Me.MailSetting.Clone()
             .JointSettings.AddRange(Me._jointSettings.Clone())
             .FSUnitSettings.AddRange(Me._fsUnitSettings.Clone())

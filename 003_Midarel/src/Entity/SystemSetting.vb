@@ -288,23 +288,36 @@ Public Class SystemSetting
             .BuildingName = _BuildingName
             .SystemName = _SystemName
             .ControllerID = _ControllerID
+            .ControllerNo = _ControllerNo
             .IntegrationServer = _IntegrationServer
             .GatewayCount = _GatewayCount
             .LocalServerCount = _LocalServerCount
             .RemoteWatchServerCount = _RemoteWatchServerCount
+            .ControllerBuiltInIO = _ControllerBuiltInIO
+            .IOKitCount = _IOKitCount
             .IndoorUnitCount = _IndoorUnitCount
             .DailyReport = _DailyReport
             .MonthlyReport = _MonthlyReport
             .LinkageLockCentralizedControl = _LinkageLockCentralizedControl
             .DateTimeFormat = _DateTimeFormat
             .FirstDayOfWeek = _FirstDayOfWeek
+            .ScheduleOperationCentralizedControl = _ScheduleOperationCentralizedControl
+            .ScheduleSettingUnit = _ScheduleSettingUnit
             .EnergyMonitoring = _EnergyMonitoring
+            .PulseConstants = _PulseConstants
             .DivideType = _DivideType
             .ReportByBill = _ReportByBill
             .FilterSignView = _FilterSignView
+            .WholeBuildingDisplayMode = _WholeBuildingDisplayMode
+            .NumberOfBlockDisplayButtons = _NumberOfBlockDisplayButtons
+            .NumberOfTenantDisplayButtons = _NumberOfTenantDisplayButtons
+            .NumberOfAreaDisplayButtons = _NumberOfAreaDisplayButtons
+            .NumberOfRCGroupIndoorDisplayButtons = _NumberOfRCGroupIndoorDisplayButtons
+            .BackLightSaveCount = _BackLightSaveCount
             .CodeFileLanguage = _CodeFileLanguage
             .TemperatureInterval = _TemperatureInterval
             .TemperatureUnit = _TemperatureUnit
+            .SignalLogic = _SignalLogic
             ' Contacts gets a new array of the same length, 10 by default, so the copy's slots can
             ' be replaced without touching the original. Contacts must not be Nothing here, or
             ' Length throws.

@@ -99,7 +99,7 @@ Namespace Entity
         End Property
 
         Private _lineSeparator As String = ControlChars.CrLf
-        <DefaultValue("")> _
+        <DefaultValue(ControlChars.CrLf)> _
         Public Property LineSeparator() As String
             Get
                 Return _lineSeparator

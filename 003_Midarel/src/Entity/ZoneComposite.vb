@@ -588,7 +588,7 @@ Public Class ZoneComposite
 
             If indoor.IsMulti Then
                 Dim outdoor As OutdoorSetting = outdoorCollection.GetConnectedOutdoorSetting(indoor)
-                indoor.OutdoorLocalSerialNo = outdoor.No + moveValue_This
+                indoor.OutdoorLocalSerialNo = outdoor.LocalSerialNo + moveValue_This
             ElseIf indoor.IsCustom OrElse indoor.IsGeneric Then
                 indoor.OutdoorLocalSerialNo = lineNo + maxMatsuMulti + moveValue_This + moveValue_Other
                 lineNo += 1
