@@ -27,6 +27,7 @@ Public Class CommandTests
         Directory.CreateDirectory(_work)
         System.IO.File.WriteAllText(Path.Combine(_device, "logs", "a.log"), "alpha")
         System.IO.File.WriteAllText(Path.Combine(_device, "logs", "index.txt"), "index")
+        System.IO.File.WriteAllText(Path.Combine(_device, "logs", "notes.txt"), "notes")
         System.IO.File.WriteAllText(Path.Combine(_device, "system", "config.txt"), "units=2")
     End Sub
 
@@ -56,10 +57,11 @@ Public Class CommandTests
         Assert.Equal(ProcessState.Completed, _states.Single())
         Assert.Equal("alpha", System.IO.File.ReadAllText(Path.Combine(_work, "a.log")))
         Assert.Equal("units=2", System.IO.File.ReadAllText(Path.Combine(_work, "config.txt")))
-        Assert.Equal("index", New StreamReader(DirectCast(_invoker.Results("memory")(1), FtpFile())(0).LocalStream).ReadToEnd())
+        Assert.Equal("index", New StreamReader(DirectCast(_invoker.Results("memory")(1), FtpFile()).Single().LocalStream).ReadToEnd())
         Assert.EndsWith(" config.txt", DirectCast(_invoker.Results("list")(1), Listing).Single())
         Assert.Empty(Directory.GetFileSystemEntries(Path.Combine(_device, "backup")))
         Assert.Contains("index.txt", CStr(_invoker.Results("telnet")(1)))
+        Assert.Contains("ready", CStr(_invoker.Results("echo")(1)))
         Assert.True(_process.Ran)
     End Sub
 
@@ -87,7 +89,15 @@ Public Class CommandTests
 
         Assert.Empty(_failures)
         Assert.Equal(ProcessState.Completed, _states.Single())
-        Assert.Equal(2, DirectCast(_invoker.Results("list")(1), Listing).Count)
+        Assert.Equal(3, DirectCast(_invoker.Results("list")(1), Listing).Count)
+    End Sub
+
+    <Fact>
+    Public Sub AnActionCancelledByItsHandlerDoesNotRun()
+        AddHandler _invoker.ActionExecuting, Sub(sender, e) e.Cancel = True
+        Execute(2)
+
+        Assert.False(_invoker.Results.ContainsKey("list"))
     End Sub
 
     ''' <summary>Keeps what the script hands to its identifiers.</summary>
@@ -101,14 +111,22 @@ Public Class CommandTests
             Results("memory") = args
         End Sub
 
+        ''' <summary>Asks the ActionExecuting handlers first and keeps nothing when they cancel.</summary>
         <Invoke("list")>
         Private Sub OnList(ByVal args() As Object)
-            Results("list") = args
+            Dim cancel As Boolean = False
+            OnActionExecuting(DirectCast(args(0), INetDevice), Nothing, cancel)
+            If Not cancel Then Results("list") = args
         End Sub
 
         <Invoke("telnet")>
         Private Sub OnTelnet(ByVal args() As Object)
             Results("telnet") = args
+        End Sub
+
+        <Invoke("echo")>
+        Private Sub OnEcho(ByVal args() As Object)
+            Results("echo") = args
         End Sub
 
         Public Class Process

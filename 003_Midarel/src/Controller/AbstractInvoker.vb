@@ -111,7 +111,9 @@ Namespace Controller
         End Sub
 
         Protected Overridable Sub OnActionExecuting(ByVal device As INetDevice, ByVal action As ActionEntity, ByRef cancel As Boolean)
-            OnActionExecuting(New ActionCancelEventArgs(device, action, cancel))
+            Dim e As New ActionCancelEventArgs(device, action, cancel)
+            OnActionExecuting(e)
+            cancel = e.Cancel
         End Sub
 
         Protected Overridable Sub OnActionExecuting(ByVal e As ActionCancelEventArgs)

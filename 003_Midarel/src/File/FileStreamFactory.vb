@@ -32,8 +32,11 @@ Namespace File
 
         Public Function CreateFileStream(ByVal reportType As ReportType, ByVal path As String, ByVal mode As FileMode, ByVal access As FileAccess, ByVal share As FileShare, ByVal bufferSize As Integer, ByVal options As FileOptions) As AbstractFileStream
             ' The file is opened before its extension is examined, so open errors such as a
-            ' missing file surface first.
-            Return CreateFileStream(reportType, path, New FileStream(path, mode, access, share, bufferSize, options))
+            ' missing file surface first. With no reader for the extension, the file is closed.
+            Dim stream As New FileStream(path, mode, access, share, bufferSize, options)
+            Dim result As AbstractFileStream = CreateFileStream(reportType, path, stream)
+            If result Is Nothing Then stream.Close()
+            Return result
         End Function
 
         ''' <summary>

@@ -78,6 +78,7 @@ Namespace File
 
                     collection.Add(entity)
                 End While
+                readByts = CInt(_baseStream.Position)
             End Using
 
             Return readByts

@@ -75,7 +75,7 @@ Namespace File
         ''' 读文件
         ''' </summary>
         Public Function Read(ByVal server As ServerEntity) As Integer
-            ' This always returns 0. The whole text is passed to SetRomInformation in one piece.
+            ' Returns the bytes read. The whole text is passed to SetRomInformation in one piece.
             Dim position As Integer = 0
 
             Dim encoding As System.Text.Encoding = _template.Encoding
@@ -86,6 +86,7 @@ Namespace File
             Using reader As New StreamReader(_baseStream, encoding)
                 Dim lines As String = reader.ReadToEnd
                 server.SetRomInformation(lines)
+                position = CInt(_baseStream.Position)
             End Using
             Return position
         End Function

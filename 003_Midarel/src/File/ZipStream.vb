@@ -72,15 +72,18 @@ Namespace File
             End If
 
             ' The entry is extracted to a temporary file and loaded into memory, then the file is
-            ' deleted. If extraction throws, the temporary file is left on disk.
+            ' deleted, also when extraction throws.
             Dim tempFile As String = Path.GetTempFileName
-            Me.Extract(name, tempFile)
-            Dim bin() As Byte = System.IO.File.ReadAllBytes(tempFile)
-            ' A MemoryStream built over the byte array starts at position 0.
-            _baseStream = New MemoryStream(bin)
-            _baseStream.Seek(0, SeekOrigin.Begin)
-            System.IO.File.Delete(tempFile)
-            Return bin.Length
+            Try
+                Me.Extract(name, tempFile)
+                Dim bin() As Byte = System.IO.File.ReadAllBytes(tempFile)
+                ' A MemoryStream built over the byte array starts at position 0.
+                _baseStream = New MemoryStream(bin)
+                _baseStream.Seek(0, SeekOrigin.Begin)
+                Return bin.Length
+            Finally
+                System.IO.File.Delete(tempFile)
+            End Try
         End Function
 
         ''' <summary>

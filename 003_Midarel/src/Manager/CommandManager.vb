@@ -294,9 +294,9 @@ Namespace Manager
                                             For Each p As String In paths
                                                 Dim fpath As String = p.Substring(p.IndexOf("/"), p.LastIndexOf("/") - p.IndexOf("/") + 1)
                                                 fpaths.Add(fpath)
-                                                If p.IndexOf("*") > -1 AndAlso Not p.IndexOf("*") = p.Length - 1 Then
+                                                If p.IndexOf("*") > -1 AndAlso Not p.EndsWith("/*") Then
                                                     'ワイルドカードがあり、ディレクトリか？
-                                                    fnames.Add(p.Substring(p.IndexOf("*")))
+                                                    fnames.Add(p.Substring(p.LastIndexOf("/") + 1))
                                                 Else
                                                     fnames.Add(String.Empty)
                                                 End If
@@ -450,9 +450,12 @@ Namespace Manager
                                         If Not String.IsNullOrEmpty(current.Response) Then
                                             responses &= telnetClient.WaitFor(current.Response)
                                         Else
+                                            ' With no Response there is no prompt to wait for: the
+                                            ' step takes the text that has come, once it is more
+                                            ' than blanks (such as the rest of the last prompt).
                                             Do
                                                 responses &= telnetClient.Stream.Read()
-                                            Loop
+                                            Loop Until responses.Trim().Length > 0
                                         End If
                                     End If
                                     successful = True

@@ -29,6 +29,7 @@ Public Class VersionManager
   End Sub
 
   Public Function GetVersion(ByVal systemType As SystemTypes, ByVal systemVersion As String) As VersionEntity
+    If _collection Is Nothing Then Return Nothing
     For Each item As VersionEntity In _collection.Items
       If systemType = item.SystemType Then
         ' The pattern may match anywhere in the version string, ignoring case. The first match
