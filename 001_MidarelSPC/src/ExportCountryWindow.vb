@@ -299,7 +299,7 @@ Partial Public Class ExportCountryWindow
         For Each item As KeyValuePair(Of String, Entity.CityInformationEntity) In addedDictionary
 
             ''0. エクスポートデータの取得
-            Dim sheet As Infragistics.Excel.Worksheet = book.Worksheets.Add(GetSheetName(item.Key))
+            Dim sheet As Infragistics.Excel.Worksheet = book.Worksheets.Add(GetSheetName(item.Key, book))
             ''1. ヘッダー出力
             ''1-1. タイトル
             sheet.Rows(0).Cells(0).Value = "Month"
@@ -330,19 +330,25 @@ Partial Public Class ExportCountryWindow
         Next
 
 
-        book.Save(Me.FileTextBox.Text)
+        book.Save(fileName)
     End Sub
     ''' <summary>
     ''' Keys longer than 31 characters are cut. For example, "United Kingdom - Newcastle upon Tyne"
-    ''' becomes "United Kingdom - Newcastle upon". Two keys sharing their first 31 characters
-    ''' therefore map to the same sheet name.
+    ''' becomes "United Kingdom - Newcastle upon". When the book already has a sheet of the cut
+    ''' name, the name ends in "~" and a number instead, as in "United Kingdom - Newcastle up~2".
     ''' </summary>
-    Private Function GetSheetName(ByVal cityName As String) As String
+    Private Function GetSheetName(ByVal cityName As String, ByVal book As Infragistics.Excel.Workbook) As String
         If cityName.Length <= SheetNameMaxLength Then
             Return cityName
         End If
 
-        Return cityName.Substring(0, SheetNameMaxLength)
+        Dim name As String = cityName.Substring(0, SheetNameMaxLength)
+        Dim number As Integer = 1
+        Do While book.Worksheets.Any(Function(sheet) String.Compare(sheet.Name, name, True) = 0)
+            number += 1
+            name = String.Format("{0}~{1}", cityName.Substring(0, SheetNameMaxLength - CStr(number).Length - 1), number)
+        Loop
+        Return name
     End Function
 #End Region
 

@@ -255,11 +255,11 @@ Public Class ImportCountryWindow
         Dim worksheet As Infragistics.Excel.Worksheet = book.Worksheets(0)
 
         ' The first four header cells on the first sheet must read exactly Month, Day, Hour and
-        ' DBT (C). Any other layout is rejected with message 403.
-        If worksheet.Rows(0).Cells(0).Value.ToString = "Month" Then
-            If worksheet.Rows(0).Cells(1).Value.ToString = "Day" Then
-                If worksheet.Rows(0).Cells(2).Value.ToString = "Hour" Then
-                    If worksheet.Rows(0).Cells(3).Value.ToString = "DBT (C)" Then
+        ' DBT (C). Any other layout, an empty cell too, is rejected with message 403.
+        If CStr(worksheet.Rows(0).Cells(0).Value) = "Month" Then
+            If CStr(worksheet.Rows(0).Cells(1).Value) = "Day" Then
+                If CStr(worksheet.Rows(0).Cells(2).Value) = "Hour" Then
+                    If CStr(worksheet.Rows(0).Cells(3).Value) = "DBT (C)" Then
                         GoTo OK
                     End If
                 End If
@@ -267,13 +267,19 @@ Public Class ImportCountryWindow
         End If
         Throw New ApplicationException(MessageManager.GetMessage(403))
 OK:
-        items.Records.Clear()
+        ' The rows are read into a new collection that replaces the city's records only when all
+        ' have been read, so a failed import leaves them as they were.
+        Dim records As New RecordCollection
         ' 8760 is 365 × 24, one reading per hour of a non-leap year. Data rows 1 to 8760 follow
-        ' the header in row 0, so the sheet needs 8761 rows.
+        ' the header in row 0, so the sheet needs 8761 rows; an empty cell among them is rejected
+        ' with message 403.
         Dim max As Integer = 8760
         Dim count As Integer = 0
         For row As Integer = 1 To max
-            items.Records.Add(New RecordEntity( _
+            For column As Integer = 0 To 3
+                If worksheet.Rows(row).Cells(column).Value Is Nothing Then Throw New ApplicationException(MessageManager.GetMessage(403))
+            Next
+            records.Add(New RecordEntity( _
                                   worksheet.Rows(row).Cells(0).Value, _
                                   worksheet.Rows(row).Cells(1).Value, _
                                   worksheet.Rows(row).Cells(2).Value, _
@@ -282,6 +288,7 @@ OK:
             ' Progress is a percentage. For example, after 4380 rows it is 4380 / 8760 * 100 = 50.
             _progress.Progress = count / max * 100
         Next
+        items.Records = records
 
     End Sub
 #End Region

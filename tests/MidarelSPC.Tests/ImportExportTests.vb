@@ -37,11 +37,11 @@ Public Class ImportExportTests
         Return city
     End Function
 
-    Private Function MakeBook(header As String, start As Double) As String
+    Private Function MakeBook(header As String, start As Double, Optional count As Integer = 8760) As String
         Dim book As New Workbook
         Dim sheet As Worksheet = book.Worksheets.Add("Sheet1")
         Dim rows As New List(Of Object()) From {New Object() {"Month", "Day", "Hour", header}}
-        rows.AddRange(MakeCity("", start).Records.Select(Function(r) New Object() {r.Month, r.Day, r.Hour, r.Value}))
+        rows.AddRange(MakeCity("", start, count).Records.Select(Function(r) New Object() {r.Month, r.Day, r.Hour, r.Value}))
         For row As Integer = 0 To rows.Count - 1
             For column As Integer = 0 To 3
                 sheet.Rows(row).Cells(column).Value = rows(row)(column)
@@ -125,6 +125,9 @@ Public Class ImportExportTests
 
         Assert.Equal({Message(403)}, Import(parameter, MakeBook("Temperature", 0), "Testland", "Alpha"))
         Assert.Equal({Message(403)}, Import(parameter, MakeBook("Temperature", 0), "Land A", "Badtown"))
+        Assert.Equal({Message(403)}, Import(parameter, MakeBook("DBT (C)", 0, 24), "Land A", "Short"))
+        Dim controller As New TemperatureController
+        Assert.Throws(Of ApplicationException)(Sub() controller.EndImport(controller.BeginImport(MakeBook("DBT (C)", 0, 24), New CityInformationEntity("Short"))))
         Assert.Equal({"Land A"}, parameter.Countries.Select(Function(c) c.Name))
         Assert.Empty(Country(parameter, "Land A").Cities)
         Assert.Equal(_saved, File.ReadAllText(_countryFile))
@@ -145,6 +148,9 @@ Public Class ImportExportTests
         Assert.Equal({Message(402), Message(404)}, Import(parameter, book, "Land A", "One", DialogResult.OK))
         AssertRecords(MakeCity("One", 30), Country(parameter, "Land A").Cities(0))
         AssertRecords(MakeCity("One", 30), New CountryInformationManager().Read()(0).Cities(0))
+
+        Assert.Equal({Message(402), Message(403)}, Import(parameter, MakeBook("DBT (C)", 0, 24), "Land A", "One", DialogResult.OK))
+        AssertRecords(MakeCity("One", 30), Country(parameter, "Land A").Cities(0))
     End Sub
 
     <Theory>
@@ -173,6 +179,21 @@ Public Class ImportExportTests
                 Assert.Equal(If(row < records.Count, CObj(records(row).Value), Nothing), sheet.Rows(row + 1).Cells(3).Value)
             Next
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ExportOfCitiesWhoseSheetNamesCutAlikeWritesEach()
+        Dim parameter As New Parameter With {.Countries = New CountryInformationCollection From {New CountryInformationEntity("Land A")}}
+        Country(parameter, "Land A").Cities.Add(MakeCity("Newcastle upon Tyne, the north", 1, 1))
+        Country(parameter, "Land A").Cities.Add(MakeCity("Newcastle upon Tyne, the south", 2, 1))
+        Dim file As String = Path.Combine(_folder, "long.xls")
+
+        Assert.Equal({Message(302)}, Run(New ExportCountryWindow, parameter, "ExportToolStripButton",
+            {"CategoryComboBox", CInt(ExportSetting.Country), "CountryComboBox", "Land A", "FileTextBox", file}))
+
+        Dim book As Workbook = Workbook.Load(file)
+        Assert.Equal({"Land A - Newcastle upon Tyne, t", "Land A - Newcastle upon Tyne,~2"}, book.Worksheets.Select(Function(s) s.Name))
+        Assert.Equal(New Object() {1.0, 2.0}, book.Worksheets.Select(Function(s) s.Rows(1).Cells(3).Value))
     End Sub
 
     <Fact>

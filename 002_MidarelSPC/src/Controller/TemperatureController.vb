@@ -74,16 +74,20 @@ Public Class TemperatureController
             Throw New ApplicationException
         End If
         Dim workSheet = workBook.Worksheets(0)
-        If workSheet.Rows(0).Cells(0).Value.ToString <> "Month" OrElse _
-            workSheet.Rows(0).Cells(1).Value.ToString <> "Day" OrElse _
-            workSheet.Rows(0).Cells(2).Value.ToString <> "Hour" OrElse _
-            workSheet.Rows(0).Cells(3).Value.ToString <> "DBT (C)" Then
+        If CStr(workSheet.Rows(0).Cells(0).Value) <> "Month" OrElse _
+            CStr(workSheet.Rows(0).Cells(1).Value) <> "Day" OrElse _
+            CStr(workSheet.Rows(0).Cells(2).Value) <> "Hour" OrElse _
+            CStr(workSheet.Rows(0).Cells(3).Value) <> "DBT (C)" Then
             Throw New ApplicationException
         End If
         Dim total = 8760
         Dim progress = 0
-        ' 8760 rows is 365 days × 24 hours. Anything past row 8760 is ignored.
+        ' 8760 rows is 365 days × 24 hours. Anything past row 8760 is ignored; an empty cell before
+        ' it is rejected like a wrong header.
         For index = 1 To 8760
+            For column = 0 To 3
+                If workSheet.Rows(index).Cells(column).Value Is Nothing Then Throw New ApplicationException
+            Next
             items.Records.Add(New RecordEntity( _
                               CInt(workSheet.Rows(index).Cells(0).Value), _
                               CInt(workSheet.Rows(index).Cells(1).Value), _
