@@ -105,6 +105,7 @@ Public Class CalculateTests
     <Theory>
     <InlineData("0601", "1015", "1101", "0331", 24, 137, 151)>
     <InlineData("0601", "0630", "0301", "0310", 1, 30, 10)>
+    <InlineData("0501", "0531", "0301", "0310", 1, 31, 10)>
     Public Sub DaysAndHoursOfEachSeason(coolFrom As String, coolTo As String, heatFrom As String, heatTo As String _
         , hourCount As Integer, coolDays As Integer, heatDays As Integer)
         Dim sheet As ISheet = Report(coolFrom, coolTo, heatFrom, heatTo, Enumerable.Range(24 - hourCount + 1, hourCount).ToArray()).GetSheetAt(0)
@@ -132,6 +133,37 @@ Public Class CalculateTests
         Assert.Equal(2 * COOL36, summary.TwoRoomCoolPower, 0.000001)
         Assert.Equal(COOL37, summary.TwoRoomOtherPower, 0.000001)
         Assert.Equal(HEAT19, summary.TwoRoomHeatPower, 0.00001)
+    End Sub
+
+    ''' <summary>The one-room balance points lie on the one-room load line (half the two-room load),
+    ''' where the load meets the capacity line each point is solved on. Cooling interlevel 0.8 puts
+    ''' Tb = 32.276 below 35: load 1.0 x (Tb - 21) / 14 = 0.8 + (0.812 - 0.8) / 6 x (35 - Tb); its
+    ''' consumption runs from D8 = 200 / 0.9 toward the lower one, 0.94 x D8. Heating interlevel 2.0
+    ''' puts Te = 2.456 below 5.5: load 1.0 x (21 - Te) / 21 = 0.601 + (0.87129 - 0.601) x (Te + 8.5)
+    ''' / 10.5.</summary>
+    <Fact>
+    Public Sub OneRoomBalancePointsLieOnTheOneRoomLoad()
+        Dim param As Parameter = MakeParameter()
+        param.Models(0).NewCool.InterlevelCapacity = 0.8
+        param.Models(0).NewHeat.InterlevelCapacity = 2.0
+        Dim pattern As New PatternEntity With {.Item = 0, .CoolTemperatureStart = 21, .CoolTemperatureOutside = 35 _
+            , .HeatTemperatureStart = 21, .HeatTemperatureOutside = 0}
+        Dim energy As New Energy(pattern, param, param.Models(0), New DataTable())
+        Dim cool As CoolConditionOneRoom = energy.NewCoolCondition.OneRoom
+
+        Assert.Equal(805.447, cool.TbBl, 3)
+        Assert.Equal(216.169, cool.TbConsumption, 3)
+        Assert.Equal(883.035, energy.NewHeatCondition.OneRoom.Bl, 3)
+    End Sub
+
+    ''' <summary>The 7 C defrost COP is its own capacity over its own consumption, the lower defrost
+    ''' pair (2.24 x 0.68978 kW, 742 x 0.85595 W) divided by 0.601 and 0.801.</summary>
+    <Fact>
+    Public Sub DefrostCopAtSevenDegreesUsesItsOwnPair()
+        Dim heat As New HeatPerformance(MakeParameter().Models(0).NewHeat)
+
+        Assert.Equal(1545.1072 / 635.1149 * 0.801 / 0.601, heat.OneRoom.Defrosted7cCop, 4)
+        Assert.Equal(1545.1072 / 635.1149 * 0.801 / 0.601, heat.TwoRoom.Defrosted7cCop, 4)
     End Sub
 
 End Class

@@ -42,6 +42,11 @@ Namespace Calculater
 				Return Me._performance.OneRoom.InterlevelConsumption
 			End Get
 		End Property
+		Private ReadOnly Property D12() As Double
+			Get
+				Return Me._performance.OneRoom.LowerConsumption
+			End Get
+		End Property
 		Private ReadOnly Property D13() As Double
 			Get
 				Return Me._performance.OneRoom.LowerInterlevelConsumption
@@ -153,7 +158,7 @@ Namespace Calculater
 		End Property
 		Public ReadOnly Property TbBl() As Double
 			Get
-				Return Me.B16 * (Me.TbCelsius - Me.B17) / (Me.B18 - Me.B17) * 1000
+				Return Me.C16 * (Me.TbCelsius - Me.C17) / (Me.C18 - Me.C17) * 1000
 			End Get
 		End Property
 		Public ReadOnly Property TbCapacity() As Double
@@ -163,7 +168,7 @@ Namespace Calculater
 		End Property
 		Public ReadOnly Property TbConsumption() As Double
 			Get
-				Return Me.D8 + (Me.D13 - Me.D8) / 6 * (35 - Me.TbCelsius)
+				Return Me.D8 + (Me.D12 - Me.D8) / 6 * (35 - Me.TbCelsius)
 			End Get
 		End Property
 		Public ReadOnly Property TbCop() As Double

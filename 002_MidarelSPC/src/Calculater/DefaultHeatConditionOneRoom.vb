@@ -202,10 +202,10 @@ Public Class HeatConditionOneRoom
     End Property
     Public ReadOnly Property DefTeBl() As Double
         Get
-            If DefTeCelsius >= J27 Then
+            If DefTeCelsius >= K27 Then
                 Return 0
             Else
-                Return J30 * (J27 - DefTeCelsius) / (J27 - J28) * 1000
+                Return K30 * (K27 - DefTeCelsius) / (K27 - K28) * 1000
             End If
         End Get
     End Property

@@ -224,8 +224,7 @@ Namespace Calculater
 
         Public ReadOnly Property Defrosted7cCop() As Double
             Get
-                ' Built from the LowerDefrosted pair, so it always equals LowerDefrostedCop.
-                Return LowerDefrostedCapacity * 1000 / LowerDefrostedConsumption
+                Return Defrosted7cCapacity * 1000 / Defrosted7cConsumption
             End Get
         End Property
 

@@ -91,6 +91,9 @@ Public Class CityInformationEntity
         ' Ordinal and case-sensitive, unlike the culture-aware ordering in CompareTo.
         Return Me.Name.Equals(other.Name)
     End Function
+    Public Overrides Function GetHashCode() As Integer
+        Return Me.Name.GetHashCode()
+    End Function
 End Class
 
 <XmlInclude(GetType(RecordEntity))> _

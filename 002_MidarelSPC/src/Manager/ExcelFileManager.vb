@@ -191,8 +191,8 @@ Namespace Manager
                     End If
                 Case TYPE_OTHER
                     ' Unclamped cooling dates minus the summer window. For 0501-1031 this selects
-                    ' May, June and October.
-                    filter.AppendFormat(" AND ((MMDD >= {0} AND MMDD < {1}) OR ((MMDD > {2} AND MMDD <= {3})))", _
+                    ' May, June and October, and for 0501-0531 May alone.
+                    filter.AppendFormat(" AND (MMDD >= {0} AND MMDD <= {3}) AND (MMDD < {1} OR MMDD > {2})", _
                                         fromDate, _
                                         SUMMER_START, _
                                         SUMMER_END, _
@@ -498,6 +498,7 @@ Namespace Manager
             worksheet1.Shapes.Add(image2)
 
             chart1.Dispose()
+            chart2.Dispose()
         End Sub
 
         Private Function PixelsToTwips(ByVal pixels As Single) As Single
