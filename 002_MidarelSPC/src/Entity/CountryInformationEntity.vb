@@ -84,6 +84,9 @@ Public Class CountryInformationEntity
         End If
         Return Me.Name.Equals(other.Name)
     End Function
+    Public Overrides Function GetHashCode() As Integer
+        Return Me.Name.GetHashCode()
+    End Function
 
 End Class
 End Namespace
