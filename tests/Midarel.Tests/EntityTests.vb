@@ -24,15 +24,23 @@ Public Class EntityTests
         Assert.True(outdoor = outdoor.Clone())
         Dim humidifiers(1) As HumidifierEntity
         Dim remotes(1) As RemoteController
+        Dim indoors(1) As IndoorModel
+        Dim outdoors(1) As OutdoorModel
         For i As Integer = 0 To 1
             humidifiers(i) = New HumidifierEntity With {.No = 1}
             humidifiers(i).CapacityRank.Add("009")
             remotes(i) = New RemoteController With {.No = 1, .Name = "R"}
             remotes(i).Images.Add("r.png")
+            indoors(i) = New IndoorModel With {.No = 1}
+            indoors(i).Capacity.Add(New IndoorCapacity With {.No = 3})
+            outdoors(i) = New OutdoorModel With {.No = 1}
+            outdoors(i).Capacity.Add(New OutdoorCapacity With {.No = 1})
         Next
         Assert.True(humidifiers(0).Equals(humidifiers(1)))
         Assert.True(remotes(0) = remotes(1))
         Assert.Equal(remotes(0).GetHashCode(), remotes(1).GetHashCode())
+        Assert.True(indoors(0) = indoors(1))
+        Assert.True(outdoors(0) = outdoors(1))
     End Sub
 
     <Fact>
@@ -40,11 +48,12 @@ Public Class EntityTests
         Dim controller As New ControllerModel With {.No = 1, .Name = "C", .Image = Nothing}
         Assert.True(controller.Equals(New ControllerModel With {.No = 1, .Name = "C", .Image = Nothing}))
         Assert.False(controller.Equals(New ControllerModel With {.No = 1, .Name = "C"}))
-        Dim models As New HashSet(Of Object) From {controller, New ControllerModel(), New PmvModel(), New RemoteController()}
+        Dim models As New HashSet(Of Object) From {controller, New ControllerModel(), New PmvModel(), New RemoteController(), New FSModel()}
         Assert.True(New PmvModel() = New PmvModel())
+        Assert.True(New FSModel() = New FSModel())
         Assert.False(New PmvModel() = New PmvModel With {.Name = "P"})
         Assert.False(New RemoteController() = New RemoteController With {.Name = "R"})
-        Assert.Equal(4, models.Count)
+        Assert.Equal(5, models.Count)
     End Sub
 
     <Fact>

@@ -149,12 +149,12 @@ Public Class FSModel
         ' And evaluates every comparison, so all eight fields are read even after a mismatch.
         Return (Me.No.Equals(other.No)) And _
                (Me.UnitType.Equals(other.UnitType)) And _
-               (Me.Name.Equals(other.Name)) And _
+               (String.Equals(Me.Name, other.Name)) And _
                (Me.MaxConnect.Equals(other.MaxConnect)) And _
                (Me.MinHorsePower.Equals(other.MinHorsePower)) And _
                (Me.MaxHorsePower.Equals(other.MaxHorsePower)) And _
-               (Me.Image.Equals(other.Image)) And _
-               (Me.Metafile.Equals(other.Metafile))
+               (String.Equals(Me.Image, other.Image)) And _
+               (String.Equals(Me.Metafile, other.Metafile))
 
     End Function
 
@@ -164,12 +164,12 @@ Public Class FSModel
     Public Overrides Function GetHashCode() As Integer
         Return (Me.No.GetHashCode) And _
                (Me.UnitType.GetHashCode) And _
-               (Me.Name.GetHashCode) And _
+               (If(Me.Name, "").GetHashCode) And _
                (Me.MaxConnect.GetHashCode) And _
                (Me.MinHorsePower.GetHashCode) And _
                (Me.MaxHorsePower.GetHashCode) And _
-               (Me.Image.GetHashCode) And _
-               (Me.Metafile.GetHashCode)
+               (If(Me.Image, "").GetHashCode) And _
+               (If(Me.Metafile, "").GetHashCode)
     End Function
 
     ''' <summary>ノードの内容が等しいならTrueを返す</summary>

@@ -184,24 +184,24 @@ Public Class IndoorModel
         If other Is Nothing Then Return False
 
         Return (Me.No.Equals(other.No)) And _
-               (Me.Name.Equals(other.Name)) And _
-               (Me.ShortName.Equals(other.ShortName)) And _
+               (String.Equals(Me.Name, other.Name)) And _
+               (String.Equals(Me.ShortName, other.ShortName)) And _
                (Me.Options.Equals(other.Options)) And _
-               (Me.Image.Equals(other.Image)) And _
-               (Me.Metafile.Equals(other.Metafile)) And _
-               (Me.Capacity.Equals(other.Capacity)) And _
-               (Me.Remote.Equals(other.Remote)) And _
-               (Me.Humidifiers.Equals(other.Humidifiers))
+               (String.Equals(Me.Image, other.Image)) And _
+               (String.Equals(Me.Metafile, other.Metafile)) And _
+               (Me.Capacity.SequenceEqual(other.Capacity)) And _
+               (Me.Remote.SequenceEqual(other.Remote)) And _
+               (Me.Humidifiers.SequenceEqual(other.Humidifiers))
     End Function
 
     ''' <summary>ハッシュコード取得</summary>
     ''' <returns>管理No,名称,略称のすべてが一致すればハッシュコードは等しい</returns>
     Public Overrides Function GetHashCode() As Integer
-        Return (Me.No.GetHashCode) Xor (Me.Name.GetHashCode) Xor _
-               (Me.ShortName.GetHashCode) Xor (Me.Options.GetHashCode) Xor _
-               (Me.Image.GetHashCode) Xor (Me.Metafile.GetHashCode) Xor _
-               (Me.Capacity.GetHashCode) Xor (Me.Remote.GetHashCode) Xor _
-               (Me.Humidifiers.GetHashCode)
+        Return (Me.No.GetHashCode) Xor (If(Me.Name, "").GetHashCode) Xor _
+               (If(Me.ShortName, "").GetHashCode) Xor (Me.Options.GetHashCode) Xor _
+               (If(Me.Image, "").GetHashCode) Xor (If(Me.Metafile, "").GetHashCode) Xor _
+               (Me.Capacity.Count.GetHashCode) Xor (Me.Remote.Count.GetHashCode) Xor _
+               (Me.Humidifiers.Count.GetHashCode)
     End Function
 
     ''' <summary>ノードの内容が等しいならTrueを返す</summary>

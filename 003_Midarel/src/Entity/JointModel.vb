@@ -87,26 +87,26 @@ Namespace Entity
 
             Return Me.No.Equals(other.No) _
                          And Me.UnitType.Equals(other.UnitType) _
-                         And Me.Name.Equals(other.Name) _
+                         And String.Equals(Me.Name, other.Name) _
                          And Me.Branch.Equals(other.Branch) _
                          And Me.Pipe.Equals(other.Pipe) _
                          And Me.MinHorsePower.Equals(other.MinHorsePower) _
                          And Me.MaxHorsePower.Equals(other.MaxHorsePower) _
-                         And Me.Image.Equals(other.Image) _
-                         And Me.Metafile.Equals(other.Metafile)
+                         And String.Equals(Me.Image, other.Image) _
+                         And String.Equals(Me.Metafile, other.Metafile)
 
         End Function
 
         Public Overrides Function GetHashCode() As Integer
             Return Me.No.GetHashCode() Xor _
                      Me.UnitType.GetHashCode() Xor _
-                     Me.Name.GetHashCode() Xor _
+                     If(Me.Name, "").GetHashCode() Xor _
                      Me.Branch.GetHashCode() Xor _
                      Me.Pipe.GetHashCode() Xor _
                      Me.MinHorsePower.GetHashCode() Xor _
                      Me.MaxHorsePower.GetHashCode() Xor _
-                     Me.Image.GetHashCode() Xor _
-                     Me.Metafile.GetHashCode()
+                     If(Me.Image, "").GetHashCode() Xor _
+                     If(Me.Metafile, "").GetHashCode()
         End Function
 
         ''' <summary>

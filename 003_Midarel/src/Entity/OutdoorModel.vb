@@ -88,7 +88,7 @@ Namespace Entity
                          And Me.Name.Equals(other.Name) _
                          And Me.Image.Equals(other.Image) _
                          And Me.Metafile.Equals(other.Metafile) _
-                         And Me.Capacity.Equals(other.Capacity)
+                         And Me.Capacity.SequenceEqual(other.Capacity)
         End Function
 
         Public Overrides Function GetHashCode() As Integer
@@ -96,7 +96,7 @@ Namespace Entity
                      Me.Name.GetHashCode() Xor _
                      Me.Image.GetHashCode() Xor _
                      Me.Metafile.GetHashCode() Xor _
-                     Me.Capacity.GetHashCode()
+                     Me.Capacity.Count.GetHashCode()
         End Function
 
         ''' <summary>

@@ -85,18 +85,18 @@ Namespace Entity
 
             Return Me.SystemType.Equals(other.SystemType) _
                          And Me.DeviceType.Equals(other.DeviceType) _
-                         And Me.Name.Equals(other.Name) _
-                         And Me.ModelName.Equals(other.ModelName) _
-                         And Me.Image.Equals(other.Image) _
-                         And Me.Metafile.Equals(other.Metafile)
+                         And String.Equals(Me.Name, other.Name) _
+                         And String.Equals(Me.ModelName, other.ModelName) _
+                         And String.Equals(Me.Image, other.Image) _
+                         And String.Equals(Me.Metafile, other.Metafile)
         End Function
 
         Public Overrides Function GetHashCode() As Integer
             Return Me.SystemType.GetHashCode() Xor _
                      Me.DeviceType.GetHashCode() Xor _
-                     Me.Name.GetHashCode() Xor _
-                     Me.ModelName.GetHashCode() Xor _
-                     Me.Image.GetHashCode() And Me.Metafile.GetHashCode()
+                     If(Me.Name, "").GetHashCode() Xor _
+                     If(Me.ModelName, "").GetHashCode() Xor _
+                     If(Me.Image, "").GetHashCode() And If(Me.Metafile, "").GetHashCode()
         End Function
 
         ''' <summary>
