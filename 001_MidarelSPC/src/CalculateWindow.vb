@@ -19,7 +19,7 @@ Public Class CalculateWindow
 #End Region
 
 #Region "Control Event"
-	Private Sub ExportCountryWindow_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) _
+	Private Sub CalculateWindow_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) _
 	Handles MyBase.FormClosed
 		Try
 			' Initialize hides the owner, so it must be shown again here or it stays hidden.
