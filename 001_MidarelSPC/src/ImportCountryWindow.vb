@@ -228,12 +228,12 @@ Public Class ImportCountryWindow
 
         ' The typed names are saved first because rebinding the lists clears CityComboBox.Text.
         ' They are restored afterwards, so the new entries appear and stay selected.
-        Dim name As String = CountryComboBox.Text
-        Dim name1 As String = CityComboBox.Text
+        Dim countryName As String = CountryComboBox.Text
+        Dim cityName As String = CityComboBox.Text
         SetCountryComboBox()
         SetCityComboBox()
-        CountryComboBox.Text = name
-        CityComboBox.Text = name1
+        CountryComboBox.Text = countryName
+        CityComboBox.Text = cityName
     End Sub
 
     ''' <summary>
