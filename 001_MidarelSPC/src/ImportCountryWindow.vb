@@ -175,7 +175,7 @@ Public Class ImportCountryWindow
 
     '※箇所=国名、都市名
 #Region "Parameter"
-    Private Delegate Sub ImportDelegate(ByVal fileName As String, ByVal items As CityInformationEntity)
+    Private Delegate Sub ImportDelegate(ByVal fileName As String, ByVal city As CityInformationEntity)
 #End Region
 
 #Region "Execute"
@@ -245,7 +245,7 @@ Public Class ImportCountryWindow
     End Sub
 
     '※箇所
-    Private Sub Import(ByVal fileName As String, ByVal items As CityInformationEntity)
+    Private Sub Import(ByVal fileName As String, ByVal city As CityInformationEntity)
 
         Dim book As Infragistics.Excel.Workbook = Infragistics.Excel.Workbook.Load(fileName)
         If book.Worksheets.Count = 0 Then
@@ -288,7 +288,7 @@ OK:
             ' Progress is a percentage. For example, after 4380 rows it is 4380 / 8760 * 100 = 50.
             _progress.Progress = count / max * 100
         Next
-        items.Records = records
+        city.Records = records
 
     End Sub
 #End Region
