@@ -405,13 +405,13 @@ Public Class CalculateWindow
 
 			' SelectedValue only matches if a Key equals this boxed Integer. Otherwise the
 			' selection is left as it was.
-			CoolTemperatureStartComboBox.SelectedValue = CInt(21)
-			CoolTemperatureOutsideComboBox.SelectedValue = CInt(35)
+			CoolTemperatureStartComboBox.SelectedValue = 21
+			CoolTemperatureOutsideComboBox.SelectedValue = 35
 			CoolOperationFromDateTimePicker.Value = DateTime.Now
 			CoolOperationToDateTimePicker.Value = DateTime.Now
 
-			HeatTemperatureStartComboBox.SelectedValue = CInt(21)
-			HeatTemperatureOutsideComboBox.SelectedValue = CInt(0)
+			HeatTemperatureStartComboBox.SelectedValue = 21
+			HeatTemperatureOutsideComboBox.SelectedValue = 0
 			HeatOperationFromDateTimePicker.Value = DateTime.Now
 			HeatOperationToDateTimePicker.Value = DateTime.Now
 			WorkComboBox.SelectedItem = "5"
@@ -448,12 +448,12 @@ Public Class CalculateWindow
 			CoolTemperatureStartComboBox.SelectedValue = pattern.CoolTemperatureStart
 			' The outside temperatures are hidden and are always reset to 35 and 0. The stored
 			' values are not shown.
-			CoolTemperatureOutsideComboBox.SelectedValue = CInt(35)
+			CoolTemperatureOutsideComboBox.SelectedValue = 35
 			CoolOperationFromDateTimePicker.Value = pattern.CoolOperationFrom
 			CoolOperationToDateTimePicker.Value = pattern.CoolOperationTo
 
 			HeatTemperatureStartComboBox.SelectedValue = pattern.HeatTemperatureStart
-			HeatTemperatureOutsideComboBox.SelectedValue = CInt(0)
+			HeatTemperatureOutsideComboBox.SelectedValue = 0
 			HeatOperationFromDateTimePicker.Value = pattern.HeatOperationFrom
 			HeatOperationToDateTimePicker.Value = pattern.HeatOperationTo
 			WorkComboBox.SelectedIndex = pattern.Work
