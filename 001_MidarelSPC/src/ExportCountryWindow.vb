@@ -295,7 +295,7 @@ Partial Public Class ExportCountryWindow
             addedDictionary.Add("Template", New Entity.CityInformationEntity("Template"))
         End If
 
-        Dim bCount As Integer = 0
+        Dim writtenRecords As Integer = 0
         For Each item As KeyValuePair(Of String, Entity.CityInformationEntity) In addedDictionary
 
             ''0. エクスポートデータの取得
@@ -318,12 +318,12 @@ Partial Public Class ExportCountryWindow
 
                 sheet.Rows(i + 1).Cells(3).Value = item.Value.Records(i).Value
 
-                bCount = bCount + 1
+                writtenRecords = writtenRecords + 1
                 ' "/" yields a Double, so there is no integer truncation before CInt rounds. For
                 ' example, 3 cities × 8760 records gives allRecords = 26280, and after 13140 rows
                 ' this is 50. When allRecords is 0 no record loop body runs, so this division is
                 ' never reached.
-                _progress.Progress = CInt((bCount / allRecords) * 100)
+                _progress.Progress = CInt((writtenRecords / allRecords) * 100)
 
             Next
 
