@@ -337,16 +337,16 @@ Partial Public Class ExportCountryWindow
     ''' becomes "United Kingdom - Newcastle upon". When the book already has a sheet of the cut
     ''' name, the name ends in "~" and a number instead, as in "United Kingdom - Newcastle up~2".
     ''' </summary>
-    Private Function GetSheetName(ByVal cityName As String, ByVal book As Infragistics.Excel.Workbook) As String
-        If cityName.Length <= SheetNameMaxLength Then
-            Return cityName
+    Private Function GetSheetName(ByVal key As String, ByVal book As Infragistics.Excel.Workbook) As String
+        If key.Length <= SheetNameMaxLength Then
+            Return key
         End If
 
-        Dim name As String = cityName.Substring(0, SheetNameMaxLength)
+        Dim name As String = key.Substring(0, SheetNameMaxLength)
         Dim number As Integer = 1
         Do While book.Worksheets.Any(Function(sheet) String.Compare(sheet.Name, name, True) = 0)
             number += 1
-            name = String.Format("{0}~{1}", cityName.Substring(0, SheetNameMaxLength - CStr(number).Length - 1), number)
+            name = String.Format("{0}~{1}", key.Substring(0, SheetNameMaxLength - CStr(number).Length - 1), number)
         Loop
         Return name
     End Function
