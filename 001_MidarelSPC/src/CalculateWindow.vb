@@ -196,9 +196,9 @@ Public Class CalculateWindow
 			' their text.
 			If ComparisonCheckBox.Checked Then
 				For Each tempListViewItem As ListViewItem In UnitListView.Items
-					For Each excelEntity As Entity.ModelEntity In Parameter.Others
-						If excelEntity.NewName.Equals(tempListViewItem.SubItems(1).Text) Then
-							tempListViewItem.SubItems(3).Text = excelEntity.OldName
+					For Each otherModel As Entity.ModelEntity In Parameter.Others
+						If otherModel.NewName.Equals(tempListViewItem.SubItems(1).Text) Then
+							tempListViewItem.SubItems(3).Text = otherModel.OldName
 							Exit For
 						End If
 					Next
@@ -546,8 +546,8 @@ Public Class CalculateWindow
 		' The stored model list is rebuilt in the row order of the list view, using column 1
 		' (NewName).
 		pattern.Models.Clear()
-		For Each temp As ListViewItem In UnitListView.Items
-			pattern.Models.Add(temp.SubItems(1).Text())
+		For Each item As ListViewItem In UnitListView.Items
+			pattern.Models.Add(item.SubItems(1).Text())
 		Next
 		Return patternNo
 	End Function
