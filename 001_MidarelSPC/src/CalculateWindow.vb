@@ -36,7 +36,7 @@ Public Class CalculateWindow
 	Private Sub CalculateWindow_FormClosing(ByVal sender As Object _
 		 , ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 		Try
-			Dim result As DialogResult = MessageManager.Show(201 _
+			Dim result As DialogResult = MessageManager.Show(MessageID.M201 _
 			, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
 			Select Case result
 				Case Windows.Forms.DialogResult.Cancel
@@ -182,7 +182,7 @@ Public Class CalculateWindow
 			End If
 			' A pattern can list at most 20 outdoor units.
 			If UnitListView.Items.Count = 20 Then
-				Throw New ApplicationException(MessageManager.GetMessage(202))
+				Throw New ApplicationException(MessageManager.GetMessage(MessageID.M202))
 			End If
 			Dim item As New ListViewItem()
 			item.Text = String.Format("{0}", UnitListView.Items.Count + 1)
@@ -217,7 +217,7 @@ Public Class CalculateWindow
 			If UnitListView.SelectedItems Is Nothing Then
 				Exit Sub
 			End If
-			If MessageManager.Show(203 _
+			If MessageManager.Show(MessageID.M203 _
 			, MessageBoxButtons.YesNo, MessageBoxIcon.Question) _
 			= Windows.Forms.DialogResult.No Then
 				Exit Sub
@@ -577,7 +577,7 @@ Public Class CalculateWindow
 		Dim isComparison As Boolean = ComparisonCheckBox.Checked
 		Dim writer As ExcelFileManager = New Manager.ExcelFileManager()
 		writer.Write(Parameter, pattern, Dialog.FileName, isComparison)
-		MessageManager.Show(204, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+		MessageManager.Show(MessageID.M204, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
 		' A pattern that was new is shown under its returned number. An existing one is reloaded
 		' through the text-changed handler.
 		If PatternComboBox.SelectedIndex = 0 Then

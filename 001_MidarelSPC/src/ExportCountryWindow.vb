@@ -58,7 +58,7 @@ Partial Public Class ExportCountryWindow
         Try
             Execute()
             ' Reached only when Execute returns without an exception.
-            Me.MessageManager.Show(302, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+            Me.MessageManager.Show(MessageID.M302, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
         Catch ex As ApplicationException
             ShowApplicationException(ex)
         Catch ex As Exception
@@ -254,7 +254,7 @@ Partial Public Class ExportCountryWindow
         ' Export runs on a thread-pool thread through the delegate's BeginInvoke. The delegate
         ' itself is passed as the async state so the callback can reach it.
         _progress = New ProgressDialog()
-        _progress.Message = Me.MessageManager.GetMessage(301)
+        _progress.Message = Me.MessageManager.GetMessage(MessageID.M301)
         result = exporter.BeginInvoke(Me.FileTextBox.Text, exportItems, AddressOf ExportCallback, exporter)
         _progress.ShowDialog(Me)
         ' This runs only after the progress dialog has closed. EndInvoke waits for Export to

@@ -52,7 +52,7 @@ Public Class ImportCountryWindow
 
             Execute()
 
-            MessageManager.Show(404, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+            MessageManager.Show(MessageID.M404, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
         Catch ex As ApplicationException
             ShowApplicationException(ex)
         Catch ex As Exception
@@ -203,14 +203,14 @@ Public Class ImportCountryWindow
             country.Cities.Add(city)
         Else
             '※箇所
-            If MessageManager.Show(402, MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) = Windows.Forms.DialogResult.Cancel Then Return
+            If MessageManager.Show(MessageID.M402, MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) = Windows.Forms.DialogResult.Cancel Then Return
         End If
 
         Dim method As ImportDelegate = New ImportDelegate(AddressOf Me.Import)
         ' Import runs on a thread-pool thread, so the progress dialog below can stay responsive
         ' while the workbook is read.
         _progress = New ProgressDialog
-        _progress.Message = MessageManager.GetMessage(401)
+        _progress.Message = MessageManager.GetMessage(MessageID.M401)
         Dim iResult As IAsyncResult = method.BeginInvoke(FileTextBox.Text, city, AddressOf ImportCallback, method)
         _progress.ShowDialog(Me)
 
@@ -249,7 +249,7 @@ Public Class ImportCountryWindow
 
         Dim book As Infragistics.Excel.Workbook = Infragistics.Excel.Workbook.Load(fileName)
         If book.Worksheets.Count = 0 Then
-            Throw New ApplicationException(MessageManager.GetMessage(403))
+            Throw New ApplicationException(MessageManager.GetMessage(MessageID.M403))
         End If
 
         Dim worksheet As Infragistics.Excel.Worksheet = book.Worksheets(0)
@@ -265,7 +265,7 @@ Public Class ImportCountryWindow
                 End If
             End If
         End If
-        Throw New ApplicationException(MessageManager.GetMessage(403))
+        Throw New ApplicationException(MessageManager.GetMessage(MessageID.M403))
 OK:
         ' The rows are read into a new collection that replaces the city's records only when all
         ' have been read, so a failed import leaves them as they were.
@@ -277,7 +277,7 @@ OK:
         Dim count As Integer = 0
         For row As Integer = 1 To max
             For column As Integer = 0 To 3
-                If worksheet.Rows(row).Cells(column).Value Is Nothing Then Throw New ApplicationException(MessageManager.GetMessage(403))
+                If worksheet.Rows(row).Cells(column).Value Is Nothing Then Throw New ApplicationException(MessageManager.GetMessage(MessageID.M403))
             Next
             records.Add(New RecordEntity( _
                                   worksheet.Rows(row).Cells(0).Value, _

@@ -36,7 +36,7 @@ Public Class MainWindow
 
       ' FormClosing runs for every way of closing, so this is the one place the confirmation is
       ' asked; any answer but OK keeps the window open.
-      If Me.MessageManager.Show(101, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) <> System.Windows.Forms.DialogResult.OK Then
+      If Me.MessageManager.Show(MessageID.M101, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) <> System.Windows.Forms.DialogResult.OK Then
         e.Cancel = True
       End If
 
