@@ -334,17 +334,17 @@ Namespace Manager
                         sheet.Rows(51 + i).Cells(4).Value = 1
 
                         ' Energy is built from _table, which is valid only after Summary.
-                        Dim m2 As New Calculater.Energy(_pattern, _parameter, model, _table)
+                        Dim energy As New Calculater.Energy(_pattern, _parameter, model, _table)
 
-                        sheet.Rows(22 + i).Cells(7).Value = m2.NewSummary.TwoRoomCoolPower + m2.NewSummary.TwoRoomOtherPower
-                        sheet.Rows(22 + i).Cells(12).Value = (m2.NewSummary.TwoRoomCoolPower + m2.NewSummary.TwoRoomOtherPower) * co2 / 1000
-                        sheet.Rows(22 + i).Cells(17).Value = m2.NewSummary.TwoRoomHeatPower
-                        sheet.Rows(22 + i).Cells(19).Value = m2.NewSummary.TwoRoomHeatPower * co2 / 1000
+                        sheet.Rows(22 + i).Cells(7).Value = energy.NewSummary.TwoRoomCoolPower + energy.NewSummary.TwoRoomOtherPower
+                        sheet.Rows(22 + i).Cells(12).Value = (energy.NewSummary.TwoRoomCoolPower + energy.NewSummary.TwoRoomOtherPower) * co2 / 1000
+                        sheet.Rows(22 + i).Cells(17).Value = energy.NewSummary.TwoRoomHeatPower
+                        sheet.Rows(22 + i).Cells(19).Value = energy.NewSummary.TwoRoomHeatPower * co2 / 1000
                         sheet.Rows(22 + i).Cells(21).ApplyFormula(String.Format("=H{0}+R{0}", 22 + i + 1))
-                        sheet.Rows(51 + i).Cells(7).Value = m2.OldSummary.TwoRoomCoolPower + m2.OldSummary.TwoRoomOtherPower
-                        sheet.Rows(51 + i).Cells(12).Value = (m2.OldSummary.TwoRoomCoolPower + m2.OldSummary.TwoRoomOtherPower) * co2 / 1000
-                        sheet.Rows(51 + i).Cells(17).Value = m2.OldSummary.TwoRoomHeatPower
-                        sheet.Rows(51 + i).Cells(19).Value = m2.OldSummary.TwoRoomHeatPower * co2 / 1000
+                        sheet.Rows(51 + i).Cells(7).Value = energy.OldSummary.TwoRoomCoolPower + energy.OldSummary.TwoRoomOtherPower
+                        sheet.Rows(51 + i).Cells(12).Value = (energy.OldSummary.TwoRoomCoolPower + energy.OldSummary.TwoRoomOtherPower) * co2 / 1000
+                        sheet.Rows(51 + i).Cells(17).Value = energy.OldSummary.TwoRoomHeatPower
+                        sheet.Rows(51 + i).Cells(19).Value = energy.OldSummary.TwoRoomHeatPower * co2 / 1000
                         sheet.Rows(51 + i).Cells(21).ApplyFormula(String.Format("=H{0}+R{0}", 51 + i + 1))
                         Exit For
                     End If
@@ -357,12 +357,12 @@ Namespace Manager
                             sheet.Rows(80 + i).Cells(2).Value = model.OldName
                             sheet.Rows(80 + i).Cells(4).Value = 1
 
-                            Dim m2 As New Calculater.Energy(_pattern, _parameter, model, _table)
+                            Dim energy As New Calculater.Energy(_pattern, _parameter, model, _table)
 
-                            sheet.Rows(80 + i).Cells(7).Value = m2.OldSummary.TwoRoomCoolPower + m2.OldSummary.TwoRoomOtherPower
-                            sheet.Rows(80 + i).Cells(12).Value = (m2.OldSummary.TwoRoomCoolPower + m2.OldSummary.TwoRoomOtherPower) * co2 / 1000
-                            sheet.Rows(80 + i).Cells(17).Value = m2.OldSummary.TwoRoomHeatPower
-                            sheet.Rows(80 + i).Cells(19).Value = m2.OldSummary.TwoRoomHeatPower * co2 / 1000
+                            sheet.Rows(80 + i).Cells(7).Value = energy.OldSummary.TwoRoomCoolPower + energy.OldSummary.TwoRoomOtherPower
+                            sheet.Rows(80 + i).Cells(12).Value = (energy.OldSummary.TwoRoomCoolPower + energy.OldSummary.TwoRoomOtherPower) * co2 / 1000
+                            sheet.Rows(80 + i).Cells(17).Value = energy.OldSummary.TwoRoomHeatPower
+                            sheet.Rows(80 + i).Cells(19).Value = energy.OldSummary.TwoRoomHeatPower * co2 / 1000
                             sheet.Rows(80 + i).Cells(21).ApplyFormula(String.Format("=H{0}+R{0}", 80 + i + 1))
                             Exit For
                         End If
