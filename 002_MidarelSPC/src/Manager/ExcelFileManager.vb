@@ -106,7 +106,6 @@ Namespace Manager
             ' step raises it to 2 on selected hours. That step picks only counters equal to 1, so
             ' records must start at 0.
             For flag As Integer = TYPE_COOL To TYPE_OTHER
-                Dim filterDate As Integer = flag
                 Dim fromDate As String = String.Empty
                 Dim toDate As String = String.Empty
 
@@ -122,7 +121,7 @@ Namespace Manager
                 End Select
 
                 ' Work is zero-based here, so 6 becomes 7, which means every day.
-                Dim dateFilter As String = SetFlagFromDate(filterDate, fromDate, toDate, _pattern.Work + 1)
+                Dim dateFilter As String = SetFlagFromDate(flag, fromDate, toDate, _pattern.Work + 1)
 
                 Dim count As Integer = 0
                 Dim hour1 As Integer = 0
@@ -142,14 +141,14 @@ Namespace Manager
                             hour2 = i + 1
                         End If
                         If hour1 <> 0 AndAlso hour2 <> 0 Then
-                            SetFlagFromTime(dateFilter, filterDate, hour1, hour2)
+                            SetFlagFromTime(dateFilter, flag, hour1, hour2)
                             hour1 = 0
                             hour2 = 0
                         End If
                     End If
                 Next i
                 If count Mod 2 = 1 Then
-                    SetFlagFromTime(dateFilter, filterDate, hour1, 0)
+                    SetFlagFromTime(dateFilter, flag, hour1, 0)
                 End If
             Next flag
         End Sub
