@@ -236,8 +236,6 @@ Namespace Manager
             ' dateFilter is wrapped in parentheses because it may contain OR.
             For Each row As DataRow In _table.Select(String.Format("({0}) AND ({1})", dateFilter, filter.ToString))
                 Dim value As Single = CType(row("Value"), Single)
-                Dim monthValue As String = CType(row("Month"), String)
-                Dim dayValue As String = CType(row("Day"), String)
 
                 Select Case flag
                     Case TYPE_COOL
