@@ -70,9 +70,9 @@ Namespace Manager
         ''' file written here reads back from the same path.
         ''' </summary>
         Public Sub Write(ByVal path As String, ByVal entity As Entity.ConstantEntity)
-            Dim dRead As String = IO.Path.GetDirectoryName(path)
+            Dim dWrite As String = IO.Path.GetDirectoryName(path)
 
-            If Not Directory.Exists(dRead) Then Directory.CreateDirectory(dRead)
+            If Not Directory.Exists(dWrite) Then Directory.CreateDirectory(dWrite)
             If path.EndsWith(".xml", StringComparison.InvariantCultureIgnoreCase) Then
                 Dim xWrite As New XmlFileSerializer(Of Entity.ConstantEntity)
                 xWrite.Serialize(path, entity)
