@@ -84,7 +84,7 @@ Public Class TemperatureController
         Dim progress = 0
         ' 8760 rows is 365 days × 24 hours. Anything past row 8760 is ignored; an empty cell before
         ' it is rejected like a wrong header.
-        For index = 1 To 8760
+        For index = 1 To total
             For column = 0 To 3
                 If workSheet.Rows(index).Cells(column).Value Is Nothing Then Throw New ApplicationException
             Next
