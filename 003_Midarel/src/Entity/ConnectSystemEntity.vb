@@ -109,22 +109,22 @@ Namespace Entity
                 Throw New ArgumentNullException("other")
             End If
 
-            Dim num As Integer = Me.TccLinkNo.CompareTo(other.TccLinkNo)
-            If (num <> 0) Then
-                Return num
+            Dim result As Integer = Me.TccLinkNo.CompareTo(other.TccLinkNo)
+            If (result <> 0) Then
+                Return result
             End If
 
-            num = Me.No.CompareTo(other.No)
-            If (num <> 0) Then
-                Return num
+            result = Me.No.CompareTo(other.No)
+            If (result <> 0) Then
+                Return result
             End If
 
             ' String.CompareTo uses the current culture. The constructor leaves SystemName and
             ' LineName as Nothing. A Nothing on this side throws NullReferenceException once the
             ' numeric keys tie, while a Nothing on the other side sorts first.
-            num = Me.SystemName.CompareTo(other.SystemName)
-            If (num <> 0) Then
-                Return num
+            result = Me.SystemName.CompareTo(other.SystemName)
+            If (result <> 0) Then
+                Return result
             End If
 
             Return Me.LineName.CompareTo(other.LineName)

@@ -117,14 +117,14 @@ Namespace Entity
                 Throw New ArgumentNullException("other")
             End If
 
-            Dim num As Integer = Me.ServerNo.CompareTo(other.ServerNo)
-            If (num <> 0) Then
-                Return num
+            Dim result As Integer = Me.ServerNo.CompareTo(other.ServerNo)
+            If (result <> 0) Then
+                Return result
             End If
 
-            num = Me.InterfaceNo.CompareTo(other.InterfaceNo)
-            If (num <> 0) Then
-                Return num
+            result = Me.InterfaceNo.CompareTo(other.InterfaceNo)
+            If (result <> 0) Then
+                Return result
             End If
             Return Me.ChannelNo.CompareTo(other.ChannelNo)
 
