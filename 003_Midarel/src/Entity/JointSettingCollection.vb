@@ -21,7 +21,7 @@ Namespace Entity
         Public Function GetJointSetting(ByVal no As Integer) As JointSetting
             For Each ijs As JointSetting In Me
                 If ijs.No = no Then
-                    Return DirectCast(ijs, JointSetting)
+                    Return ijs
                 End If
             Next
             Return Nothing

@@ -319,7 +319,7 @@ Namespace Manager
                                                 ' A clone is used so each per-path event carries its
                                                 ' own Request without changing the stored action.
                                                 Dim action As ActionEntity = current.Clone()
-                                                action.Request = CStr(fpaths(j) & " " & fnames(j))
+                                                action.Request = fpaths(j) & " " & fnames(j)
                                                 OnActionExecution(server, action, Nothing)
                                             Next
                                         Else
@@ -372,7 +372,7 @@ Namespace Manager
                                             ' Each path gets its own event, using a clone so the
                                             ' shared action keeps its Request.
                                             Dim action As ActionEntity = current.Clone()
-                                            action.Request = CStr(f)
+                                            action.Request = f
                                             OnActionExecution(server, action, Nothing)
                                         Next
                                     ElseIf tokens(0).ToLower = "list" Then

@@ -39,7 +39,7 @@ Public Class FileMappingManager
           manager.Decrypt(writer, buffer, "ENCRYPTION_KEY_PLACEHOLDER")
           Using source As New MemoryStream(writer.ToArray)
             Dim serializer As New XmlFileSerializer(Of OrganizeCollection)
-            _collection = CType(serializer.Deserialize(source), OrganizeCollection)
+            _collection = serializer.Deserialize(source)
           End Using
         End Using
       End Using

@@ -46,7 +46,7 @@ Public Class TableManager
           manager.Decrypt(writer, buffer, "ENCRYPTION_KEY_PLACEHOLDER")
           Using source As New MemoryStream(writer.ToArray)
             Dim serializer As New XmlFileSerializer(Of TableCollection)
-            _tableCollection = CType(serializer.Deserialize(source), TableCollection)
+            _tableCollection = serializer.Deserialize(source)
           End Using
         End Using
       End Using
