@@ -932,8 +932,7 @@ Public Class ServerEntity
     Dim minute As Integer = CInt(items(1))
     ' Every result shares one fixed day, so results compare by time of day alone. Non-numeric
     ' parts throw InvalidCastException.
-    Dim target As New Date(2000, 1, 1, hour, minute, 0)
-    Return target
+    Return New Date(2000, 1, 1, hour, minute, 0)
   End Function
 
   ''' <summary>
