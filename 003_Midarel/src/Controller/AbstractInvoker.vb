@@ -36,16 +36,16 @@ Namespace Controller
             ' Only non-public instance methods are scanned, so the attribute on a Public method is
             ' ignored. A marked method must be a Sub taking one Object(), or CreateDelegate throws
             ' here and the constructor fails.
-            Dim _methods() As MethodInfo = Me.GetType.GetMethods(System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+            Dim methods() As MethodInfo = Me.GetType.GetMethods(System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
 
-            For Each _method As MethodInfo In _methods
-                Dim invokeAttrs() As Attribute.InvokeAttribute = DirectCast(_method.GetCustomAttributes(GetType(Attribute.InvokeAttribute), False), Attribute.InvokeAttribute())
+            For Each method As MethodInfo In methods
+                Dim invokeAttrs() As Attribute.InvokeAttribute = DirectCast(method.GetCustomAttributes(GetType(Attribute.InvokeAttribute), False), Attribute.InvokeAttribute())
                 If invokeAttrs.Length <> 0 Then
                     Dim invokeAttr As Attribute.InvokeAttribute = invokeAttrs(0)
                     ' When two methods share an identifier only the first found is kept, and
                     ' GetMethods gives no fixed order.
                     If _invokeMethods.ContainsKey(invokeAttr.Identifier) = False Then
-                        _invokeMethods.Add(invokeAttr.Identifier, DirectCast([Delegate].CreateDelegate(GetType(Action(Of Object())), Me, _method), Action(Of Object())))
+                        _invokeMethods.Add(invokeAttr.Identifier, DirectCast([Delegate].CreateDelegate(GetType(Action(Of Object())), Me, method), Action(Of Object())))
                     End If
                 End If
             Next
