@@ -98,8 +98,8 @@ Namespace Entity
         Protected Function CloneableClone() As Object Implements System.ICloneable.Clone
             ' The new instance starts as Positive. Every field is then overwritten, so the
             ' source's logic is kept.
-            Dim obj = New Channel()
-            With obj
+            Dim clone = New Channel()
+            With clone
                 .Name = _name
                 .IOFunction = _ioFunction
 
@@ -107,7 +107,7 @@ Namespace Entity
                 .PulseConstants = _pulseConstants
                 .SerialNo = _serialNo
             End With
-            CloneableClone = obj
+            CloneableClone = clone
         End Function
 #End Region
 

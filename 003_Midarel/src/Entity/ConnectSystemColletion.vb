@@ -34,11 +34,11 @@ Namespace Entity
         Public Function CloneableClone() As Object Implements System.ICloneable.Clone
             ' Each entity is copied through its own Clone, so editing the copy leaves this
             ' collection untouched. Order is kept, and an empty collection yields an empty copy.
-            Dim obj = New ConnectSystemColletion()
+            Dim clone = New ConnectSystemColletion()
             For Each entity As ConnectSystemEntity In Me
-                obj.Add(entity.Clone())
+                clone.Add(entity.Clone())
             Next
-            Return obj
+            Return clone
         End Function
 #End Region
 

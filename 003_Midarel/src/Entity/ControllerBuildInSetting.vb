@@ -74,8 +74,8 @@ Namespace Entity
         ''' <returns>複製されたオブジェクト。</returns>
         ''' <remarks></remarks>
         Public Function CloneableClone() As Object Implements System.ICloneable.Clone
-            Dim Obj = New ControllerBuildInSetting()
-            With Obj
+            Dim clone = New ControllerBuildInSetting()
+            With clone
                 .IOInterface = Me._ioInterface.Clone()
                 ' The array is rebuilt and each element cloned, so the copy shares neither the
                 ' array nor its elements.
@@ -90,7 +90,7 @@ Namespace Entity
 
                 .PulseInterface = array
             End With
-            Return Obj
+            Return clone
         End Function
 #End Region
     End Class

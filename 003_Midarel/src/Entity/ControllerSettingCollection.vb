@@ -49,11 +49,11 @@ Namespace Entity
         Public Function CloneableClone() As Object Implements System.ICloneable.Clone
             ' Entities are cloned, so the copy can be edited separately. Order is kept, so a
             ' sorted list stays sorted and GetEntity still works on it.
-            Dim obj = New ControllerSettingCollection()
+            Dim clone = New ControllerSettingCollection()
             For Each entity As ControllerSettingEntity In Me
-                obj.Add(entity.Clone())
+                clone.Add(entity.Clone())
             Next
-            Return obj
+            Return clone
         End Function
 #End Region
 

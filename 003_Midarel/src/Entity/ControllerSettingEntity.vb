@@ -124,15 +124,15 @@ Namespace Entity
 
 #Region "ICloneable の実装"
         Public Function CloneableClone() As Object Implements System.ICloneable.Clone
-            Dim Obj = New ControllerSettingEntity()
-            With Obj
+            Dim clone = New ControllerSettingEntity()
+            With clone
                 .No = Me._no
                 .Name = Me._name
                 ' The systems are cloned entry by entry, so the copy's list is independent of this
                 ' one.
                 .ConnectSystemCollection = Me._connectSystemCollection.Clone
             End With
-            Return Obj
+            Return clone
         End Function
 #End Region
 

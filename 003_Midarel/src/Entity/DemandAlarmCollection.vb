@@ -43,11 +43,11 @@ Namespace Entity
         Protected Function CloneableClone() As Object Implements System.ICloneable.Clone
             ' Entities are cloned, so the copy is independent. Order is kept, so a sorted list
             ' stays searchable.
-            Dim Obj = New DemandAlarmCollection()
+            Dim clone = New DemandAlarmCollection()
             For Each entity As DemandAlarmEntity In Me
-                Obj.Add(entity.Clone)
+                clone.Add(entity.Clone)
             Next
-            Return Obj
+            Return clone
         End Function
 
     End Class

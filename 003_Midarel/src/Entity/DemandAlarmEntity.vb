@@ -91,14 +91,14 @@ Namespace Entity
 
         Protected Function CloneableClone() As Object Implements System.ICloneable.Clone
             ' All fields are integers, so the copy shares nothing with the source.
-            Dim Obj As New DemandAlarmEntity()
-            With Obj
+            Dim clone As New DemandAlarmEntity()
+            With clone
                 .ServerNo = Me._serverNo
                 .InterfaceNo = Me._interfaceNo
                 .ChannelNo = Me._channelNo
                 .DemandAlarm = Me._demandAlarm
             End With
-            Return Obj
+            Return clone
         End Function
 
 #End Region

@@ -38,16 +38,16 @@ Namespace Entity
         Protected Function CloneableClone() As Object Implements ICloneable.Clone
 
             ' Each entity is cloned into the new instance's own list, and order is kept.
-            Dim Obj As New DemandCollection()
+            Dim clone As New DemandCollection()
 
-            With Obj
+            With clone
                 Dim Deman As DemandEntity
                 For Each Deman In Me._demands
                     .Demands.Add(Deman.Clone)
                 Next
             End With
 
-            Return Obj
+            Return clone
 
         End Function
 

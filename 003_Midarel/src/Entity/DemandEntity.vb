@@ -82,11 +82,11 @@ Namespace Entity
         End Function
 
         Protected Function CloneableClone() As Object Implements System.ICloneable.Clone
-            Dim Obj As New DemandEntity(Me._no, Me._name)
-            With Obj
+            Dim clone As New DemandEntity(Me._no, Me._name)
+            With clone
                 .TallyClassification = Me._tallyClassification
             End With
-            Return Obj
+            Return clone
         End Function
 
         Public Function CompareTo(ByVal obj As Object) As Integer Implements System.IComparable.CompareTo

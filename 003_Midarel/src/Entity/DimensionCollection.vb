@@ -30,11 +30,11 @@ Namespace Entity
         ''' the same order.
         ''' </summary>
         Private Function ICloneable_Clone() As Object Implements System.ICloneable.Clone
-            Dim obj = New DimensionCollection()
+            Dim clone = New DimensionCollection()
             For Each entity As DimensionEntity In Me
-                obj.Add(entity.Clone())
+                clone.Add(entity.Clone())
             Next
-            Return obj
+            Return clone
         End Function
 #End Region
 

@@ -87,11 +87,11 @@ Namespace Entity
             Return CType(Me.CloneableClone(), DummyCollection)
         End Function
         Private Function ICloneable_Clone() As Object Implements System.ICloneable.Clone
-            Dim obj = New DummyCollection()
+            Dim clone = New DummyCollection()
             For Each entity As DummyEntity In Me
-                obj.Add(entity.Clone())
+                clone.Add(entity.Clone())
             Next
-            Return obj
+            Return clone
         End Function
 #End Region
 

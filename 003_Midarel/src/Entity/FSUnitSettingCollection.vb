@@ -85,11 +85,11 @@ Namespace Entity
         Private Function ICloneable_Clone() As Object Implements System.ICloneable.Clone
             ' Each setting is copied with FSUnitSetting.Clone, so the new collection holds
             ' separate settings in the same order.
-            Dim obj As New FSUnitSettingCollection()
+            Dim clone As New FSUnitSettingCollection()
             For Each Entity As FSUnitSetting In Me
-                obj.Add(Entity.Clone())
+                clone.Add(Entity.Clone())
             Next
-            Return obj
+            Return clone
         End Function
 #End Region
 

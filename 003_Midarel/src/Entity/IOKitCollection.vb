@@ -24,11 +24,11 @@ Namespace Entity
             ' As a Private implementation, this is called through an ICloneable reference. Each
             ' interface is copied with its own Clone, so the new collection holds separate items
             ' in the same order. An empty collection gives an empty copy.
-            Dim obj As New IOKitCollection()
+            Dim clone As New IOKitCollection()
             For Each item As IOKitInterface In Me
-                obj.Add(item.Clone())
+                clone.Add(item.Clone())
             Next
-            Return obj
+            Return clone
         End Function
 #End Region
 

@@ -1001,9 +1001,9 @@ Namespace Entity
         ''' PipeLengthEntity.Clone.
         ''' </summary>
         Protected Function CloneableClone() As Object
-            Dim newObj As New OutdoorSetting
+            Dim clone As New OutdoorSetting
 
-            With newObj
+            With clone
                 .No = Me._no
                 .Server = Me._server
                 .InterfaceNo = Me._interfaceNo
@@ -1056,7 +1056,7 @@ Namespace Entity
                 .GasPipe.AddRange(Me._gasPipe.Clone)
                 .LiquidPipe.AddRange(Me._liquidPipe.Clone)
             End With
-            Return newObj
+            Return clone
         End Function
 
         Private Function ICloneableClone() As Object Implements System.ICloneable.Clone

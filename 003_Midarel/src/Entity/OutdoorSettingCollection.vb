@@ -242,11 +242,11 @@ Namespace Entity
         ''' OutdoorSetting objects in the same order.
         ''' </summary>
         Private Function ICloneableClone() As Object Implements System.ICloneable.Clone
-            Dim newObj As New Midarel.Entity.OutdoorSettingCollection
+            Dim clone As New Midarel.Entity.OutdoorSettingCollection
             For Each outdoor As Entity.OutdoorSetting In Me
-                newObj.Add(outdoor.Clone)
+                clone.Add(outdoor.Clone)
             Next
-            Return newObj
+            Return clone
         End Function
 
 #End Region

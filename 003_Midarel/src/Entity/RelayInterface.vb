@@ -97,8 +97,8 @@ Namespace Entity
         End Function
 
         Protected Function CloneableClone() As Object
-            Dim newObj As New RelayInterface
-            With newObj
+            Dim clone As New RelayInterface
+            With clone
                 .InterfaceNo = Me._interfaceNo
                 ' The copy gets its own array; Channels must not be Nothing here.
                 Dim channels(Me._channels.Length - 1) As Channel
@@ -107,7 +107,7 @@ Namespace Entity
                 Next
                 .Channels = channels
             End With
-            Return newObj
+            Return clone
         End Function
 
         Private Function ICloneableClone() As Object Implements System.ICloneable.Clone
