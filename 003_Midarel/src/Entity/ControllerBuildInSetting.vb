@@ -80,15 +80,15 @@ Namespace Entity
                 ' The array is rebuilt and each element cloned, so the copy shares neither the
                 ' array nor its elements.
                 Dim count As Integer = Me._pulseInterface.Length - 1
-                Dim array(count) As RelayInterface
+                Dim pulseInterfaces(count) As RelayInterface
 
                 For i As Integer = 0 To count
                     ' Every slot must hold an interface. A Nothing slot throws
                     ' NullReferenceException here.
-                    array(i) = Me._pulseInterface(i).Clone
+                    pulseInterfaces(i) = Me._pulseInterface(i).Clone
                 Next
 
-                .PulseInterface = array
+                .PulseInterface = pulseInterfaces
             End With
             Return clone
         End Function

@@ -41,9 +41,9 @@ Namespace Entity
             Dim clone As New DemandCollection()
 
             With clone
-                Dim Deman As DemandEntity
-                For Each Deman In Me._demands
-                    .Demands.Add(Deman.Clone)
+                Dim demand As DemandEntity
+                For Each demand In Me._demands
+                    .Demands.Add(demand.Clone)
                 Next
             End With
 
