@@ -542,16 +542,16 @@ Namespace Manager
                     If Not String.IsNullOrEmpty(current.Identifier) Then
                         ' The clone's Request holds the identifier, so the event shows which
                         ' handler ran.
-                        Dim a As ActionEntity = current.Clone()
-                        a.Request = current.Identifier
+                        Dim action As ActionEntity = current.Clone()
+                        action.Request = current.Identifier
                         Try
                             ' The invoker gets every parameter gathered for this step, in order.
                             ' The server always comes first, then any extra tokens, then the file
                             ' arrays, listing or response text.
                             _invoker.Invoke(current.Identifier, parameters.ToArray())
-                            OnActionExecution(server, a, Nothing)
+                            OnActionExecution(server, action, Nothing)
                         Catch ex As Exception
-                            OnActionExecution(server, a, ex)
+                            OnActionExecution(server, action, ex)
                             ' A failing invoker turns a successful protocol step into a failure.
                             ' Unless IgnoreException is set, this leads to the ScriptException
                             ' below.
