@@ -246,30 +246,30 @@ Namespace Entity
         ''' "reports\sub\x.txt"; level 0 gives just "x.txt".
         ''' </summary>
         Private Function GetEntryName(ByVal entryPath As String) As String
-            Dim c As String = String.Empty
+            Dim prefix As String = String.Empty
             Dim i As Integer = _level - 1
             Do While (i >= 0)
                 Dim di As New DirectoryInfo(entryPath)
                 Dim itemName As String = di.Parent.Name
                 ' A root parent such as "C:\" is skipped so no drive appears in the entry name.
                 If Not String.Equals(itemName, Path.GetPathRoot(_fullName), StringComparison.InvariantCultureIgnoreCase) Then
-                    If Not String.IsNullOrEmpty(c) Then
-                        c = di.Parent.Name + Path.DirectorySeparatorChar + c
+                    If Not String.IsNullOrEmpty(prefix) Then
+                        prefix = di.Parent.Name + Path.DirectorySeparatorChar + prefix
                     Else
-                        c = di.Parent.Name
+                        prefix = di.Parent.Name
                     End If
                 End If
                 entryPath = di.Parent.FullName
                 i -= 1
             Loop
-            If Not String.IsNullOrEmpty(c) Then
-                c += Path.DirectorySeparatorChar
+            If Not String.IsNullOrEmpty(prefix) Then
+                prefix += Path.DirectorySeparatorChar
             End If
             If Me.IsDirectory Then
                 Dim di As New DirectoryInfo(_fullName)
-                Return c + di.Name + Path.DirectorySeparatorChar
+                Return prefix + di.Name + Path.DirectorySeparatorChar
             End If
-            Return c + Path.GetFileName(_fullName)
+            Return prefix + Path.GetFileName(_fullName)
         End Function
 
     End Class
