@@ -65,26 +65,26 @@ Namespace Entity
 
             Dim outdoor As Midarel.Entity.OutdoorSetting = Nothing
 
-            For Each _outdoor As Midarel.Entity.OutdoorSetting In Me
+            For Each candidate As Midarel.Entity.OutdoorSetting In Me
                 If indoor.IsMulti Then
-                    If Not _outdoor.IsMulti Then
+                    If Not candidate.IsMulti Then
                         Continue For
                     End If
                 Else
-                    If indoor.UnitType = _outdoor.UnitType Then
+                    If indoor.UnitType = candidate.UnitType Then
                         Continue For
                     End If
                 End If
 
                 ' Only a parent on the same Server, InterfaceNo and LineAddress qualifies, and
                 ' FileWrite NotAllowed excludes it. The first match in collection order wins.
-                If _outdoor.Server = indoor.Server AndAlso _
-                   _outdoor.InterfaceNo = indoor.InterfaceNo AndAlso _
-                   _outdoor.LineAddress = indoor.LineAddress AndAlso _
-                   _outdoor.ModelNo = 1 AndAlso _
-                   _outdoor.FileWrite <> Permissions.NotAllowed Then
+                If candidate.Server = indoor.Server AndAlso _
+                   candidate.InterfaceNo = indoor.InterfaceNo AndAlso _
+                   candidate.LineAddress = indoor.LineAddress AndAlso _
+                   candidate.ModelNo = 1 AndAlso _
+                   candidate.FileWrite <> Permissions.NotAllowed Then
 
-                    outdoor = _outdoor
+                    outdoor = candidate
                     Exit For
                 End If
             Next
@@ -103,26 +103,26 @@ Namespace Entity
             Dim outdoorGroup As New List(Of Midarel.Entity.OutdoorSetting)
 
             With Me
-                For Each _outdoor As Midarel.Entity.OutdoorSetting In Me
+                For Each outdoor As Midarel.Entity.OutdoorSetting In Me
                     If indoor.IsMulti Then
-                        If Not _outdoor.IsMulti Then
+                        If Not outdoor.IsMulti Then
                             Continue For
                         End If
                     Else
-                        If indoor.UnitType = _outdoor.UnitType Then
+                        If indoor.UnitType = outdoor.UnitType Then
                             Continue For
                         End If
                     End If
 
-                    If _outdoor.Server = indoor.Server AndAlso _
-                       _outdoor.InterfaceNo = indoor.InterfaceNo AndAlso _
-                       _outdoor.LineAddress = indoor.LineAddress AndAlso _
-                       _outdoor.IsParent AndAlso _
-                       _outdoor.FileWrite <> Permissions.NotAllowed Then
+                    If outdoor.Server = indoor.Server AndAlso _
+                       outdoor.InterfaceNo = indoor.InterfaceNo AndAlso _
+                       outdoor.LineAddress = indoor.LineAddress AndAlso _
+                       outdoor.IsParent AndAlso _
+                       outdoor.FileWrite <> Permissions.NotAllowed Then
 
                         If isParentOnly Then
-                            If _outdoor.IsParent Then
-                                outdoorGroup.Add(_outdoor)
+                            If outdoor.IsParent Then
+                                outdoorGroup.Add(outdoor)
                             End If
                         Else
                             ' Children exist only in the returned list. Each is a clone with No =
@@ -130,16 +130,16 @@ Namespace Entity
                             ' combined model name. Example: parent No 4 with three combined models
                             ' adds No 5 and 6, ModelNo 2 and 3. A count of 0 or 1 adds none.
                             ' GetOutdoorCapacity must not return Nothing here.
-                            outdoorGroup.Add(_outdoor)
+                            outdoorGroup.Add(outdoor)
 
                             '組合せ台数分処理
                             Dim capacity As Midarel.Entity.OutdoorCapacity = _
-                                equipment.GetOutdoorCapacity(_outdoor.UnitType, _outdoor.CapacityNo)
+                                equipment.GetOutdoorCapacity(outdoor.UnitType, outdoor.CapacityNo)
 
                             For i As Integer = 1 To capacity.CombinedModel.Count - 1
-                                Dim newOutdoor As Midarel.Entity.OutdoorSetting = _outdoor.Clone()
-                                newOutdoor.No = _outdoor.No + i
-                                newOutdoor.ParentID = _outdoor.No
+                                Dim newOutdoor As Midarel.Entity.OutdoorSetting = outdoor.Clone()
+                                newOutdoor.No = outdoor.No + i
+                                newOutdoor.ParentID = outdoor.No
                                 newOutdoor.ModelNo = i + 1
                                 newOutdoor.ModelName = capacity.CombinedModel(i)
                                 outdoorGroup.Add(newOutdoor)
@@ -164,46 +164,46 @@ Namespace Entity
             Dim setting As New List(Of Midarel.Entity.OutdoorSetting)
 
             '室外機
-            For Each _outdoor As Midarel.Entity.OutdoorSetting In Me
+            For Each outdoor As Midarel.Entity.OutdoorSetting In Me
                 ' Outdoor units are taken regardless of FileWrite; only the packages below are
                 ' limited to FileWrite Allowed.
-                If _outdoor.Server <> serverNo Then
+                If outdoor.Server <> serverNo Then
                     Continue For
                 End If
 
-                setting.Add(_outdoor)
+                setting.Add(outdoor)
 
                 '組合せ台数分処理
                 Dim capacity As Midarel.Entity.OutdoorCapacity = _
-                    equipment.GetOutdoorCapacity(_outdoor.UnitType, _outdoor.CapacityNo)
+                    equipment.GetOutdoorCapacity(outdoor.UnitType, outdoor.CapacityNo)
 
                 ' Same expansion as in GetOutdoorSettingGroup, except that ModelName is not set,
                 ' so each child keeps the parent's.
                 For i As Integer = 1 To capacity.CombinedModel.Count - 1
-                    Dim newOutdoor As Midarel.Entity.OutdoorSetting = _outdoor.Clone()
-                    newOutdoor.No = _outdoor.No + i
-                    newOutdoor.ParentID = _outdoor.No
+                    Dim newOutdoor As Midarel.Entity.OutdoorSetting = outdoor.Clone()
+                    newOutdoor.No = outdoor.No + i
+                    newOutdoor.ParentID = outdoor.No
                     newOutdoor.ModelNo = i + 1
                     setting.Add(newOutdoor)
                 Next
             Next
 
             '直膨パッケージ
-            For Each _indoor As Midarel.Entity.IndoorSetting In zone.GetIndoorList
-                If _indoor.Server <> serverNo OrElse _indoor.FileWrite <> Permissions.Allowed Then
+            For Each indoor As Midarel.Entity.IndoorSetting In zone.GetIndoorList
+                If indoor.Server <> serverNo OrElse indoor.FileWrite <> Permissions.Allowed Then
                     Continue For
                 End If
-                If Not _indoor.IsCustom() Then
+                If Not indoor.IsCustom() Then
                     Continue For
                 End If
 
-                Dim indoorCapacity As Midarel.Entity.IndoorCapacity = equipment.GetIndoorCapacity(_indoor.ModelType, _indoor.CapacityNo)
+                Dim indoorCapacity As Midarel.Entity.IndoorCapacity = equipment.GetIndoorCapacity(indoor.ModelType, indoor.CapacityNo)
                 Dim outdoorCapacity As Midarel.Entity.OutdoorCapacity = _
-                    equipment.GetOutdoorCapacity(_indoor.UnitType, indoorCapacity.OutdoorNo)
+                    equipment.GetOutdoorCapacity(indoor.UnitType, indoorCapacity.OutdoorNo)
 
                 ' Packages are built anew on every call and never stored in this collection. Each
                 ' keeps No 1 from the default constructor.
-                setting.Add(New Midarel.Entity.OutdoorSetting(_indoor, indoorCapacity, outdoorCapacity))
+                setting.Add(New Midarel.Entity.OutdoorSetting(indoor, indoorCapacity, outdoorCapacity))
             Next
 
             Return setting
@@ -222,11 +222,11 @@ Namespace Entity
 
             ' Returns the stored settings themselves, with no combined-model expansion and no
             ' FileWrite filter.
-            For Each _outdoor As Midarel.Entity.OutdoorSetting In Me
-                If _outdoor.Server <> serverNo OrElse _outdoor.InterfaceNo <> interfaceNo Then
+            For Each outdoor As Midarel.Entity.OutdoorSetting In Me
+                If outdoor.Server <> serverNo OrElse outdoor.InterfaceNo <> interfaceNo Then
                     Continue For
                 Else
-                    setting.Add(_outdoor)
+                    setting.Add(outdoor)
                 End If
             Next
 
