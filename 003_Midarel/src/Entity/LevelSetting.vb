@@ -23,13 +23,13 @@ Namespace Entity
         ''' </summary>
         Public ReadOnly Property EnableLevel() As Integer
             Get
-                Dim c As Integer = 0
+                Dim count As Integer = 0
                 For Each level As LevelEntity In Me.Levels
                     If level.Use Then
-                        c = c + 1
+                        count = count + 1
                     End If
                 Next
-                Return c
+                Return count
             End Get
         End Property
 
