@@ -712,27 +712,27 @@ Public Class ServerEntity
     Dim result As Boolean = False
     Select Case Me.BackupScheduling
       Case Scheduling.Daily
-        If Me._backupSchedule(0).Hour = target.Hour AndAlso _
-           Me._backupSchedule(0).Minute = target.Minute Then
+        If Me._backupSchedule(Scheduling.Daily).Hour = target.Hour AndAlso _
+           Me._backupSchedule(Scheduling.Daily).Minute = target.Minute Then
           result = True
         End If
       Case Scheduling.Weekly
         ' DayOfWeek converts with Sunday as 0 and Saturday as 6.
-        If Me._backupSchedule(1).No = CInt(target.DayOfWeek) AndAlso _
-           Me._backupSchedule(1).Hour = target.Hour AndAlso _
-           Me._backupSchedule(1).Minute = target.Minute Then
+        If Me._backupSchedule(Scheduling.Weekly).No = CInt(target.DayOfWeek) AndAlso _
+           Me._backupSchedule(Scheduling.Weekly).Hour = target.Hour AndAlso _
+           Me._backupSchedule(Scheduling.Weekly).Minute = target.Minute Then
           result = True
         End If
       Case Scheduling.Monthly
-        Dim no As Integer = Me._backupSchedule(2).No
+        Dim no As Integer = Me._backupSchedule(Scheduling.Monthly).No
         ' Days past the end of the month are clamped. No 31 runs on the 30th of a 30-day month,
         ' and on the 28th or 29th in February.
         If no > Date.DaysInMonth(target.Year, target.Month) Then
           no = Date.DaysInMonth(target.Year, target.Month)
         End If
         If no = target.Day AndAlso _
-           Me._backupSchedule(2).Hour = target.Hour AndAlso _
-           Me._backupSchedule(2).Minute = target.Minute Then
+           Me._backupSchedule(Scheduling.Monthly).Hour = target.Hour AndAlso _
+           Me._backupSchedule(Scheduling.Monthly).Minute = target.Minute Then
           result = True
         End If
     End Select
@@ -750,24 +750,24 @@ Public Class ServerEntity
     Dim result As Boolean = False
     Select Case Me.DownloadScheduling
       Case Scheduling.Daily
-        If Me._downloadSchedule(0).Hour = target.Hour AndAlso _
-           Me._downloadSchedule(0).Minute = target.Minute Then
+        If Me._downloadSchedule(Scheduling.Daily).Hour = target.Hour AndAlso _
+           Me._downloadSchedule(Scheduling.Daily).Minute = target.Minute Then
           result = True
         End If
       Case Scheduling.Weekly
-        If Me._downloadSchedule(1).No = CInt(target.DayOfWeek) AndAlso _
-           Me._downloadSchedule(1).Hour = target.Hour AndAlso _
-           Me._downloadSchedule(1).Minute = target.Minute Then
+        If Me._downloadSchedule(Scheduling.Weekly).No = CInt(target.DayOfWeek) AndAlso _
+           Me._downloadSchedule(Scheduling.Weekly).Hour = target.Hour AndAlso _
+           Me._downloadSchedule(Scheduling.Weekly).Minute = target.Minute Then
           result = True
         End If
       Case Scheduling.Monthly
-        Dim no As Integer = Me._downloadSchedule(2).No
+        Dim no As Integer = Me._downloadSchedule(Scheduling.Monthly).No
         If no > Date.DaysInMonth(target.Year, target.Month) Then
           no = Date.DaysInMonth(target.Year, target.Month)
         End If
         If no = target.Day AndAlso _
-           Me._downloadSchedule(2).Hour = target.Hour AndAlso _
-           Me._downloadSchedule(2).Minute = target.Minute Then
+           Me._downloadSchedule(Scheduling.Monthly).Hour = target.Hour AndAlso _
+           Me._downloadSchedule(Scheduling.Monthly).Minute = target.Minute Then
           result = True
         End If
     End Select
@@ -874,7 +874,7 @@ Public Class ServerEntity
         ' Times that did not move are left alone, and so is their No.
         If item.ToString() <> value Then
           '*** 月間作成時刻が更新処理と重なる場合は１日遅らせる
-          If i = 2 AndAlso Me.DailyReport > value Then
+          If i = Scheduling.Monthly AndAlso Me.DailyReport > value Then
             item.No += 1
             ' 31 becomes 32 and wraps to 1; 0 is also reset to 1.
             If item.No = 0 OrElse item.No > 31 Then item.No = 1
