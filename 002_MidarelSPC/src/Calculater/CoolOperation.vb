@@ -32,7 +32,7 @@ Namespace Calculater
 		''' <summary>
 		''' Same binning as CoolHour, applied to the OtherDBT column.
 		''' </summary>
-		Public ReadOnly Property OhterHour() As Double
+		Public ReadOnly Property OtherHour() As Double
 			Get
 				If Me._celsius <= Me._condition.Temperature.Start Then
 					Return 0
@@ -53,12 +53,12 @@ Namespace Calculater
 			Get
 				' The hour counts are evaluated here and passed as values, so the per-room objects
 				' never query the table themselves.
-				Return New CoolOperationTwoRoom(Me._celsius, Me._condition, Me.CoolHour, Me.OhterHour)
+				Return New CoolOperationTwoRoom(Me._celsius, Me._condition, Me.CoolHour, Me.OtherHour)
 			End Get
 		End Property
 		Public ReadOnly Property OneRoom() As CoolOperationOneRoom
 			Get
-				Return New CoolOperationOneRoom(Me._celsius, Me._condition, Me.CoolHour, Me.OhterHour)
+				Return New CoolOperationOneRoom(Me._celsius, Me._condition, Me.CoolHour, Me.OtherHour)
 			End Get
 		End Property
 		Public Sub New(ByVal celsius As Integer, ByVal condition As CoolCondition, ByVal table As System.Data.DataTable)

@@ -7,7 +7,7 @@ Namespace Calculater
 		Private _celsius As Integer
 		Private _condition As CoolCondition
 		Private _coolHour As Double
-		Private _ohterHour As Double
+		Private _otherHour As Double
 #Region " Test "
 
 		Private ReadOnly Property B6() As Double
@@ -237,9 +237,9 @@ Namespace Calculater
 				Return Me.BalanceConsumption * Me._coolHour / 1000
 			End Get
 		End Property
-		Public ReadOnly Property OhterPower() As Double
+		Public ReadOnly Property OtherPower() As Double
 			Get
-				Return Me.BalanceConsumption * Me._ohterHour / 1000
+				Return Me.BalanceConsumption * Me._otherHour / 1000
 			End Get
 		End Property
 
@@ -255,22 +255,22 @@ Namespace Calculater
 			End Get
 		End Property
 
-		Public ReadOnly Property OhterLoad() As Double
+		Public ReadOnly Property OtherLoad() As Double
 			Get
 				If Me.NormalCapacity > Me.Bl Then
-					Return Me._ohterHour * Me.Bl / 1000
+					Return Me._otherHour * Me.Bl / 1000
 				Else
-					Return Me._ohterHour * Me.NormalCapacity / 1000
+					Return Me._otherHour * Me.NormalCapacity / 1000
 				End If
 			End Get
 		End Property
 #End Region
 
-		Public Sub New(ByVal celsius As Integer, ByVal condition As CoolCondition, ByVal coolHour As Double, ByVal ohterHour As Double)
+		Public Sub New(ByVal celsius As Integer, ByVal condition As CoolCondition, ByVal coolHour As Double, ByVal otherHour As Double)
 			Me._celsius = celsius
 			Me._condition = condition
 			Me._coolHour = coolHour
-			Me._ohterHour = ohterHour
+			Me._otherHour = otherHour
 		End Sub
 	End Class
 End Namespace

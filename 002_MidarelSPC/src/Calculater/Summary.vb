@@ -36,7 +36,7 @@ Namespace Calculater
             Get
                 Dim r As Double = 0
                 For Each item As CoolOperation In _coolOperation
-                    r = r + item.OneRoom.OhterPower
+                    r = r + item.OneRoom.OtherPower
                 Next
                 Return r
             End Get
@@ -46,7 +46,7 @@ Namespace Calculater
             Get
                 Dim r As Double = 0
                 For Each item As CoolOperation In _coolOperation
-                    r = r + item.OneRoom.OhterLoad
+                    r = r + item.OneRoom.OtherLoad
                 Next
                 Return r
             End Get
@@ -99,7 +99,7 @@ Namespace Calculater
             Get
                 Dim r As Double = 0
                 For Each item As CoolOperation In _coolOperation
-                    r = r + item.TwoRoom.OhterPower
+                    r = r + item.TwoRoom.OtherPower
                 Next
                 Return r
             End Get
@@ -109,7 +109,7 @@ Namespace Calculater
             Get
                 Dim r As Double = 0
                 For Each item As CoolOperation In _coolOperation
-                    r = r + item.TwoRoom.OhterLoad
+                    r = r + item.TwoRoom.OtherLoad
                 Next
                 Return r
             End Get

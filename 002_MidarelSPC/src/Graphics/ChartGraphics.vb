@@ -59,8 +59,8 @@ Public Class ChartGraphics
         Return _baseChart.Chart.Header.Text
     End Function
 
-    Public Sub SetSize(witdh As Integer, height As Integer)
-        _baseChart.Width = witdh
+    Public Sub SetSize(width As Integer, height As Integer)
+        _baseChart.Width = width
         _baseChart.Height = height
         ' Redraws at the new size before a bitmap or metafile is taken.
         _baseChart.Refresh()
